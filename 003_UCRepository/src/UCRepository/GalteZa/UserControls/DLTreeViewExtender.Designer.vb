@@ -1,0 +1,17 @@
+Namespace UCRepository.GalteZa.UserControls
+
+    Partial Class DLTreeViewExtender
+
+        Private components As System.ComponentModel.Container = Nothing
+
+        Private Sub InitializeComponent()
+            ' 
+            ' DLTreeViewExtender
+            ' 
+            Me.SuspendLayout()
+            Me.ResumeLayout(False)
+        End Sub
+
+    End Class
+
+End Namespace
