@@ -187,13 +187,13 @@ Partial Public Class SqlLib
         If Not _CurrentConnectionStatus = cs Then
             _CurrentConnectionStatus = cs
             Select Case cs
-                Case SqlLib.Connection_Status_Enum.Connection_ClosedOffline
+                Case SqlLib.Connection_Status_Enum.Connection_Status_Offline
                     _LastConnectionStatusString = "Offline"
-                Case SqlLib.Connection_Status_Enum.Connection_Online
+                Case SqlLib.Connection_Status_Enum.Connection_Status_Online
                     _LastConnectionStatusString = "Online"
-                Case SqlLib.Connection_Status_Enum.ConnectionOpen_UnknownError
+                Case SqlLib.Connection_Status_Enum.Connection_Status_Unknown
                     _LastConnectionStatusString = "Unknown Error"
-                Case SqlLib.Connection_Status_Enum.ConnectionStatus_TimeoutExpired
+                Case SqlLib.Connection_Status_Enum.Connection_Status_Timeout
                     _LastConnectionStatusString = "Timeout Expired"
 
             End Select
@@ -284,7 +284,11 @@ Partial Public Class SqlLib
             ' Built once with the .NET provider when the value is Nothing or empty. Assigning ""
             ' forces a rebuild on the next read, and assigning any other string bypasses the
             ' per-engine builders.
-            If _ConnectionString Is Nothing Or _ConnectionString = "" Then _ConnectionString = BuildConnectionString(True, EnumSQLServerConnectionStringProvider.ProviderDotNet)
+            ' A change of Settings (IsDirty) rebuilds it too.
+            If _ConnectionString Is Nothing Or _ConnectionString = "" Or (_Settings IsNot Nothing AndAlso _Settings.IsDirty) Then
+                _ConnectionString = BuildConnectionString(True, EnumSQLServerConnectionStringProvider.ProviderDotNet)
+                If _Settings IsNot Nothing Then _Settings.IsDirty = False
+            End If
             Return _ConnectionString
         End Get
         Set(ByVal value As String)
@@ -340,6 +344,10 @@ Partial Public Class SqlLib
         ' The key is the prefix plus an engine suffix; with MySQL, prefix "X" reads
         ' Config("X_MySQL"). NuoDB and any other type read the bare prefix, so a statement must
         ' exist under that name for them.
+        ' Config(name) is case-sensitive under Mono, so the name is matched to the property's own case.
+        For Each p As System.Configuration.SettingsProperty In Config.Properties
+            If String.Equals(p.Name, stFunctionName, StringComparison.OrdinalIgnoreCase) Then stFunctionName = p.Name
+        Next
         Return CStr(Config(stFunctionName))
     End Function
 

@@ -122,7 +122,7 @@ Partial Public Class SqlLib
         Connection_Status_MissingMandatoryValues
         Connection_Status_Cannot_Generate_SSPI
         Connection_Status_Timeout
-
+        Redy = Connection_Status_Online
 
     End Enum
 
@@ -171,6 +171,7 @@ Partial Public Class SqlLib
         ProviderNativeClient9 = 2
         ProviderNativeClient10 = 3
         ProviderNativeClient11 = 4
+        SqlClient = ProviderDotNet
     End Enum
 
 

@@ -159,7 +159,7 @@ Partial Public Class SqlLib
 				myReturn = myReturn.Replace(sValue.ToString, "")
 			Next
 		Catch ex As Exception
-			ReportError(ex, "", TelbeTia.LogSeverity_Enum.LogSeverity_Error)
+			ReportError(ex, "", DLLogger.LogSeverity_Enum.LogSeverity_Error)
 		End Try
 
 		Return myReturn
@@ -176,7 +176,7 @@ Partial Public Class SqlLib
 	''' Do NOT rely on this method's response without checking this class's LastException if available.
 	''' Errors thrown in SqlLibrary engine are typically bubbled up LastException.
 	''' </remarks>
-	Protected Friend Function ValidateConnectionStatus() As Connection_Status_Enum
+	Public Function ValidateConnectionStatus() As Connection_Status_Enum
 
 		Dim returnVal As Boolean = False
 		Dim MyConnection As SqlConnection			' For SQL Native
@@ -257,7 +257,7 @@ Partial Public Class SqlLib
 					' exactly one branch applies.
 					If Not MyConnection Is Nothing Then
 						With MyConnection
-							If .State = Data.ConnectionState.Open Then
+							If .State = System.Data.ConnectionState.Open Then
 								_setConnectionStatus(Connection_Status_Enum.Connection_Status_Online)
 							Else
 								_setConnectionStatus(Connection_Status_Enum.Connection_Status_Offline)
@@ -266,7 +266,7 @@ Partial Public Class SqlLib
 						End With
 					ElseIf Not MyConnectionOLE Is Nothing Then
 						With MyConnectionOLE
-							If .State = Data.ConnectionState.Open Then
+							If .State = System.Data.ConnectionState.Open Then
 								_setConnectionStatus(Connection_Status_Enum.Connection_Status_Online)
 							Else
 								_setConnectionStatus(Connection_Status_Enum.Connection_Status_Offline)
@@ -275,7 +275,7 @@ Partial Public Class SqlLib
 						End With
 					ElseIf Not MyConnectionOdbc Is Nothing Then
 						With MyConnectionOdbc
-							If .State = Data.ConnectionState.Open Then
+							If .State = System.Data.ConnectionState.Open Then
 								_setConnectionStatus(Connection_Status_Enum.Connection_Status_Online)
 							Else
 								_setConnectionStatus(Connection_Status_Enum.Connection_Status_Offline)
@@ -317,7 +317,7 @@ Partial Public Class SqlLib
 					Else
 						' Some other error occured
 						_setConnectionStatus(Connection_Status_Enum.Connection_Status_Unknown)
-						ReportError(ex1, "ValidateConnectionStatus", TelbeTia.LogSeverity_Enum.LogSeverity_Error)
+						ReportError(ex1, "ValidateConnectionStatus", DLLogger.LogSeverity_Enum.LogSeverity_Error)
 						' Unrecognised errors return here without setting _LastException. The
 						' Finally block still logs the duration and closes the connection.
 						Return _CurrentConnectionStatus
@@ -342,7 +342,7 @@ Partial Public Class SqlLib
 						' TNS:no listener = Either the SID or servicename do not exists or the Listener has not yet registered that service
 						_setConnectionStatus(Connection_Status_Enum.Connection_Status_Offline)
 					Else
-						ReportError(ex1, "", TelbeTia.LogSeverity_Enum.LogSeverity_Error)
+						ReportError(ex1, "", DLLogger.LogSeverity_Enum.LogSeverity_Error)
 					End If
 				Finally
 					timer.Stop()
@@ -352,17 +352,17 @@ Partial Public Class SqlLib
 
 					' Covers exception paths where a connection was opened but not closed above.
 					If Not MyConnection Is Nothing Then
-						If Not MyConnection.State = Data.ConnectionState.Closed Then
+						If Not MyConnection.State = System.Data.ConnectionState.Closed Then
 							MyConnection.Close()
 						End If
 					End If
 					If Not MyConnectionOLE Is Nothing Then
-						If Not MyConnectionOLE.State = Data.ConnectionState.Closed Then
+						If Not MyConnectionOLE.State = System.Data.ConnectionState.Closed Then
 							MyConnectionOLE.Close()
 						End If
 					End If
 					If Not MyConnectionOdbc Is Nothing Then
-						If Not MyConnectionOdbc.State = Data.ConnectionState.Closed Then
+						If Not MyConnectionOdbc.State = System.Data.ConnectionState.Closed Then
 							MyConnectionOdbc.Close()
 						End If
 					End If
@@ -376,7 +376,7 @@ Partial Public Class SqlLib
 			End If
 
 		Catch ex As Exception
-			ReportError(ex, "ValidateConnectionStatus", TelbeTia.LogSeverity_Enum.LogSeverity_Error)
+			ReportError(ex, "ValidateConnectionStatus", DLLogger.LogSeverity_Enum.LogSeverity_Error)
 		End Try
 
 		Return _CurrentConnectionStatus
@@ -404,7 +404,7 @@ Partial Public Class SqlLib
 			iTotalTimeoutMS = Me.Settings.ConnectionTimeout * 1000 ' Convert seconds to milliseconds
 
 
-			Me.WriteDebug("ValidateConnectionStatusAsync thread state:" & CInt(thConnection.ThreadState), TelbeTia.LogSeverity_Enum.LogSeverity_Verbose, "")
+			Me.WriteDebug("ValidateConnectionStatusAsync thread state:" & CInt(thConnection.ThreadState), DLLogger.LogSeverity_Enum.LogSeverity_Verbose, "")
 
 			' The loop ends once the worker leaves Running/WaitSleepJoin or the timeout passes.
 			' ThreadState is compared for equality, so a state carrying extra flags also ends the
@@ -430,7 +430,7 @@ Partial Public Class SqlLib
 
 			thConnection = Nothing
 		Catch ex As Exception
-			ReportError(ex, "ValidateConnectionStatusAsync", TelbeTia.LogSeverity_Enum.LogSeverity_Error)
+			ReportError(ex, "ValidateConnectionStatusAsync", DLLogger.LogSeverity_Enum.LogSeverity_Error)
 			_setConnectionStatus(Connection_Status_Enum.Connection_Status_Unknown)
 		End Try
 

@@ -1,4 +1,4 @@
-Namespace UCRepository.GalteZa.UserControls
+Namespace GalteZa.UserControls
 
     Partial Class DLTreeViewExtender
 

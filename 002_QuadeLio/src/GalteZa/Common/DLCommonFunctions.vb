@@ -4,7 +4,7 @@ Imports System.IO
 Imports System.Text.RegularExpressions
 Imports System.Text
 
-Namespace UCRepository.GalteZa.Common
+Namespace GalteZa.Common
 Public Class DLCommonFunctions
 
 

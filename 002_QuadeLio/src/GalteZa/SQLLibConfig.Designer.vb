@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 
-Namespace UCRepositoryWrapper
+Namespace GalteZa
 <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Editors.SettingsDesigner.SettingsSingleFileGenerator", "10.0.0.0")>  _
 Friend NotInheritable Class SQLLibConfig
     Inherits Global.System.Configuration.ApplicationSettingsBase

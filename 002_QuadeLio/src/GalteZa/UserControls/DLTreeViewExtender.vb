@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Imports UCRepository.GalteZa.Effects
 
-Namespace UCRepository.GalteZa.UserControls
+Namespace GalteZa.UserControls
 
     <DefaultEvent("NodeMouseClick")> _
     Public Class DLTreeViewExtender
