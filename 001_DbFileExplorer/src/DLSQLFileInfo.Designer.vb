@@ -56,7 +56,7 @@ Partial Class DLSQLFileInfo
         Me.lblLogicalName = New System.Windows.Forms.Label()
         Me.lblDatabase = New System.Windows.Forms.Label()
         Me.Label13 = New System.Windows.Forms.Label()
-        Me.DlWindowTitle1 = New dbFileExplorer.DLWindowTitle()
+        Me.DlWindowTitle1 = New DLWindowTitle()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.GroupBox1.SuspendLayout()
         Me.GroupBox2.SuspendLayout()

@@ -42,13 +42,13 @@ Partial Class frmAbout
         Me.CloseToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.lblVersion = New System.Windows.Forms.Label()
         Me.linkFeedback = New System.Windows.Forms.LinkLabel()
-        Me.ContactLinks1 = New GalteZa.QuadeLio()
+        Me.ContactLinks1 = New ContactLinks()
         Me.lnkChangeLog = New System.Windows.Forms.LinkLabel()
         Me.imgLatestVersionOkIcon = New System.Windows.Forms.PictureBox()
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
         Me.PictureBox2 = New System.Windows.Forms.PictureBox()
         Me.btnOK2 = New GalteZa.DLAlphaButton()
-        Me.DlWindowTitle1 = New DLCoreEngine.DLWindowTitle()
+        Me.DlWindowTitle1 = New DLWindowTitle()
         Me.lblRegInfo = New System.Windows.Forms.Label()
         Me.pUpgradeProgress.SuspendLayout()
         Me.pbUpgrade1.SuspendLayout()
@@ -454,7 +454,7 @@ Partial Class frmAbout
     Friend WithEvents btnOK2 As GalteZa.DLAlphaButton
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
-    Friend WithEvents DlWindowTitle1 As DLCoreEngine.DLWindowTitle
+    Friend WithEvents DlWindowTitle1 As DLWindowTitle
     Friend WithEvents lnkHomepage As System.Windows.Forms.LinkLabel
     Friend WithEvents pUpgradeProgress As System.Windows.Forms.Panel
     Friend WithEvents pbUpgrade As System.Windows.Forms.ProgressBar
@@ -473,7 +473,7 @@ Partial Class frmAbout
     Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CloseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents linkFeedback As System.Windows.Forms.LinkLabel
-    Friend WithEvents ContactLinks1 As GalteZa.QuadeLio
+    Friend WithEvents ContactLinks1 As ContactLinks
     Friend WithEvents lnkChangeLog As System.Windows.Forms.LinkLabel
     Friend WithEvents lblRegInfo As System.Windows.Forms.Label
 End Class

@@ -26,7 +26,7 @@ Partial Class frmAbout_Old1
         Me.Label1 = New System.Windows.Forms.Label()
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
         Me.Button1 = New System.Windows.Forms.Button()
-        Me.btnOK2 = New dbFileExplorer.DLAlphaButton()
+        Me.btnOK2 = New DLAlphaButton()
         Me.Label2 = New System.Windows.Forms.Label()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -119,7 +119,7 @@ Partial Class frmAbout_Old1
     End Sub
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents btnOK2 As dbFileExplorer.DLAlphaButton
+    Friend WithEvents btnOK2 As DLAlphaButton
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents Label2 As System.Windows.Forms.Label
 End Class

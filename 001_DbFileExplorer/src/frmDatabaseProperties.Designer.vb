@@ -23,7 +23,7 @@ Partial Class frmDatabaseProperties
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmDatabaseProperties))
-        Me.btnOK = New Ascend.DLAlphaButton()
+        Me.btnOK = New DLAlphaButton()
         Me.DlDatabaseProperties1 = New dbFileExplorer.DLDatabaseProperties()
         Me.SuspendLayout()
         '
@@ -101,6 +101,6 @@ Partial Class frmDatabaseProperties
 
     End Sub
 
-    Friend WithEvents btnOK As Ascend.DLAlphaButton
+    Friend WithEvents btnOK As DLAlphaButton
     Friend WithEvents DlDatabaseProperties1 As dbFileExplorer.DLDatabaseProperties
 End Class

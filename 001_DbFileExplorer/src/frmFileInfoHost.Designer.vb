@@ -24,7 +24,7 @@ Partial Class frmFileInfoHost
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmFileInfoHost))
         Me.DlsqlFileInfo1 = New dbFileExplorer.DLSQLFileInfo()
-        Me.btnOK = New Ascend.DLAlphaButton()
+        Me.btnOK = New DLAlphaButton()
         Me.SuspendLayout()
         '
         'DlsqlFileInfo1
@@ -104,5 +104,5 @@ Partial Class frmFileInfoHost
 
     End Sub
     Friend WithEvents DlsqlFileInfo1 As dbFileExplorer.DLSQLFileInfo
-    Friend WithEvents btnOK As Ascend.DLAlphaButton
+    Friend WithEvents btnOK As DLAlphaButton
 End Class

@@ -35,7 +35,7 @@ Partial Class frmFullFileMap
 		Me.lblReadPerSecond = New System.Windows.Forms.Label()
 		Me.lblWritePerSecond = New System.Windows.Forms.Label()
 		Me.FlowLayoutPanel2 = New System.Windows.Forms.FlowLayoutPanel()
-		Me.btnRefresh = New GalteZaUC.UserControls.DLAlphaButton()
+		Me.btnRefresh = New DLAlphaButton()
 		Me.DlTableViewer1 = New GalteZa.DLTableViewer()
 		Me.PanelRefresh.SuspendLayout()
 		Me.FlowLayoutPanel1.SuspendLayout()
@@ -276,5 +276,5 @@ Partial Class frmFullFileMap
 	Friend WithEvents lblWritePerSecond As Label
 	Friend WithEvents FlowLayoutPanel2 As FlowLayoutPanel
 	Friend WithEvents Label1 As Label
-	Friend WithEvents btnRefresh As GalteZaUC.UserControls.DLAlphaButton
+	Friend WithEvents btnRefresh As DLAlphaButton
 End Class

@@ -22,6 +22,8 @@ Partial Public Class frmMain
 
     Public Sub FillTree(ByVal FillTreeHierarchy As EnumFillTreeHierarchy, Optional ByVal TheTree As DLTreeViewExtender = Nothing, Optional ByVal ForceRefresh As Boolean = False)
 
+        ' Follows sqlConn after "Change server", so the permission notice and the export use the new server.
+        __sqlConn = sqlConn
         IsLazyTableFilterExecuted = False
 
         IsTreeFilling = True

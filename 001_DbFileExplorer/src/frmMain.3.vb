@@ -419,6 +419,7 @@ Partial Public Class frmMain
             ' Stops the animation started by whichever report block threw, since that block never
             ' reached its own stop call.
             TreeView1.AnimateTreeIconStop()
+            TreeView1.ResumeLayout()
             ReportError(ex, "", LogSeverity_Enum.Error, False, Nothing)
         End Try
     End Sub

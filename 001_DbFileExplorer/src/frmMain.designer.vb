@@ -1,5 +1,6 @@
 Partial Class frmMain
     Inherits System.Windows.Forms.Form
+    Private components As System.ComponentModel.IContainer
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -15,14 +16,14 @@ Partial Class frmMain
         Me.pOptions = New System.Windows.Forms.Panel()
         Me.LoadingCircleSearchLazyBackground = New MRG.Controls.UI.LoadingCircle()
         Me.lblQuickSearchNumResults = New System.Windows.Forms.Label()
-        Me.btnChangeDatabaseNew = New dbFileExplorer.DLAlphaButton()
+        Me.btnChangeDatabaseNew = New DLAlphaButton()
         Me.FlowLayoutPanelRightButtons = New System.Windows.Forms.FlowLayoutPanel()
-        Me.btnRefreshNew = New dbFileExplorer.DLAlphaButton()
-        Me.btnSqlTools = New dbFileExplorer.DLAlphaButton()
-        Me.btnChartNew = New dbFileExplorer.DLAlphaButton()
-        Me.btnAboutNew = New dbFileExplorer.DLAlphaButton()
-        Me.btnAdvancedOptions = New dbFileExplorer.DLAlphaButton()
-        Me.btnQuickSearch = New dbFileExplorer.DLAlphaButton()
+        Me.btnRefreshNew = New DLAlphaButton()
+        Me.btnSqlTools = New DLAlphaButton()
+        Me.btnChartNew = New DLAlphaButton()
+        Me.btnAboutNew = New DLAlphaButton()
+        Me.btnAdvancedOptions = New DLAlphaButton()
+        Me.btnQuickSearch = New DLAlphaButton()
         Me.txtQuickSearch = New System.Windows.Forms.TextBox()
         Me.lblHierarchyLevel = New System.Windows.Forms.Label()
         Me.optHierarchyDatabase = New System.Windows.Forms.RadioButton()
@@ -64,7 +65,7 @@ Partial Class frmMain
         Me.cMenuFileProperties = New System.Windows.Forms.ToolStripMenuItem()
         Me.cMenuTableProperties = New System.Windows.Forms.ToolStripMenuItem()
         Me.PanelMessages = New System.Windows.Forms.Panel()
-        Me.btnSqlWarningDismiss = New dbFileExplorer.DLAlphaButton()
+        Me.btnSqlWarningDismiss = New DLAlphaButton()
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
@@ -80,8 +81,8 @@ Partial Class frmMain
         Me.ToolStripMenuItem9 = New System.Windows.Forms.ToolStripSeparator()
         Me.ServerPropertiesToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ShowEntireFileMapToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.DlIntellisenseBox1 = New dbFileExplorer.DLIntellisenseBox()
-        Me.TreeView1 = New GalteZaUC.UserControls.DLTreeViewExtender()
+        Me.DlIntellisenseBox1 = New DLIntellisenseBox()
+        Me.TreeView1 = New DLTreeViewExtender()
         Me.BackgroundWorkerLazyTableFiller = New System.ComponentModel.BackgroundWorker()
         Me.pLoading.SuspendLayout()
         Me.pOptions.SuspendLayout()

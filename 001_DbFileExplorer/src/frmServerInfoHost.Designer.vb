@@ -26,8 +26,8 @@ Partial Class frmServerInfoHost
         Dim DLLogger4 As GalteZa.DLLogger = New GalteZa.DLLogger()
         Dim SQLLibConnectionSettings6 As GalteZa.SQLLibConnectionSettings = New GalteZa.SQLLibConnectionSettings()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmServerInfoHost))
-        Me.UcServerInfo1 = New dbFileExplorer.ucServerInfo()
-        Me.DlWindowTitle2 = New Ascend.Windows.Forms.DLWindowTitle()
+        Me.UcServerInfo1 = New ucServerInfo()
+        Me.DlWindowTitle2 = New DLWindowTitle()
         Me.SuspendLayout()
         '
         'UcServerInfo1
@@ -136,5 +136,5 @@ Partial Class frmServerInfoHost
 
     End Sub
     Friend WithEvents UcServerInfo1 As ucServerInfo
-    Friend WithEvents DlWindowTitle2 As Ascend.Windows.Forms.DLWindowTitle
+    Friend WithEvents DlWindowTitle2 As DLWindowTitle
 End Class

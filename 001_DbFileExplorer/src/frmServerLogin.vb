@@ -304,10 +304,11 @@ Public Class frmServerLogin
             End If
 
             Dim mySrv = GetAutoConnectServerAddress
-            If mySrv.serverAddress IsNot Nothing Then
+            If mySrv IsNot Nothing AndAlso mySrv.serverAddress IsNot Nothing Then
                 f_RepositoryItemSelected(DLRepositoryCollection.RepositoryType_Enum.Server, mySrv, Nothing)
-                ' This runs before bgBetaChecker is started below, so IsTrialExpired still holds
-                ' its initial False value here.
+                ' This runs before bgBetaChecker is started below, so IsTrialExpired is taken
+                ' from the licence here: an invalid licence stops the connection.
+                IsTrialExpired = Not regData.IsValid
                 _ConnectToSelectedServer()
             End If
         End If

@@ -23,13 +23,13 @@ Partial Class frmTableProperties
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmTableProperties))
-        Me.btnTablePreview = New dbFileExplorer.DLAlphaButton()
-        Me.btnOK = New dbFileExplorer.DLAlphaButton()
+        Me.btnTablePreview = New DLAlphaButton()
+        Me.btnOK = New DLAlphaButton()
         Me.DlTableProperties1 = New dbFileExplorer.DLTableProperties()
-        Me.btnTablePreviewLast100 = New dbFileExplorer.DLAlphaButton()
-        Me.btnGraph = New dbFileExplorer.DLAlphaButton()
-        Me.DlAlphaButton1 = New dbFileExplorer.DLAlphaButton()
-        Me.DlWindowResizer1 = New dbFileExplorer.DLWindowResizer()
+        Me.btnTablePreviewLast100 = New DLAlphaButton()
+        Me.btnGraph = New DLAlphaButton()
+        Me.DlAlphaButton1 = New DLAlphaButton()
+        Me.DlWindowResizer1 = New DLWindowResizer()
         Me.SuspendLayout()
         '
         'btnTablePreview
@@ -352,9 +352,9 @@ Partial Class frmTableProperties
     End Sub
     Friend WithEvents btnOK As DLAlphaButton
     Friend WithEvents DlTableProperties1 As dbFileExplorer.DLTableProperties
-    Friend WithEvents btnTablePreview As dbFileExplorer.DLAlphaButton
-    Friend WithEvents btnTablePreviewLast100 As dbFileExplorer.DLAlphaButton
-    Friend WithEvents btnGraph As dbFileExplorer.DLAlphaButton
-    Friend WithEvents DlAlphaButton1 As dbFileExplorer.DLAlphaButton
-    Friend WithEvents DlWindowResizer1 As dbFileExplorer.DLWindowResizer
+    Friend WithEvents btnTablePreview As DLAlphaButton
+    Friend WithEvents btnTablePreviewLast100 As DLAlphaButton
+    Friend WithEvents btnGraph As DLAlphaButton
+    Friend WithEvents DlAlphaButton1 As DLAlphaButton
+    Friend WithEvents DlWindowResizer1 As DLWindowResizer
 End Class

@@ -27,7 +27,7 @@ Partial Class frmTableSizeChart
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmTableSizeChart))
         Me.DatabaseSizeChart1 = New dbFileExplorer.DatabaseSizeChart()
-        Me.DlWindowTitle1 = New dbFileExplorer.DLWindowTitle()
+        Me.DlWindowTitle1 = New DLWindowTitle()
         Me.SuspendLayout()
         '
         'DatabaseSizeChart1
@@ -105,5 +105,5 @@ Partial Class frmTableSizeChart
 
     End Sub
     Friend WithEvents DatabaseSizeChart1 As dbFileExplorer.DatabaseSizeChart
-    Friend WithEvents DlWindowTitle1 As dbFileExplorer.DLWindowTitle
+    Friend WithEvents DlWindowTitle1 As DLWindowTitle
 End Class

@@ -24,7 +24,7 @@ Partial Class frmTextViewer
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmTextViewer))
         Me.DlsqlEditor1 = New dbFileExplorer.DLSQLEditor()
-        Me.DlWindowTitle1 = New dbFileExplorer.DLWindowTitle()
+        Me.DlWindowTitle1 = New DLWindowTitle()
         Me.SuspendLayout()
         '
         'DlsqlEditor1

@@ -33,10 +33,10 @@ Partial Class ContactLinks
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ContactUsThroughToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripSeparator()
-        Me.btnGooglePlus = New QuadeLio.VelveMex()
-        Me.btnEmail = New QuadeLio.VelveMex()
-        Me.btnTwitter = New QuadeLio.VelveMex()
-        Me.btnWWW = New QuadeLio.VelveMex()
+        Me.btnGooglePlus = New GalteZa.DLAlphaButton()
+        Me.btnEmail = New GalteZa.DLAlphaButton()
+        Me.btnTwitter = New GalteZa.DLAlphaButton()
+        Me.btnWWW = New GalteZa.DLAlphaButton()
         Me.EmailToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
         Me.TwitterToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
         Me.EmailToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -318,10 +318,10 @@ Partial Class ContactLinks
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents btnWWW As QuadeLio.VelveMex
-    Friend WithEvents btnTwitter As QuadeLio.VelveMex
-    Friend WithEvents btnEmail As QuadeLio.VelveMex
-    Friend WithEvents btnGooglePlus As QuadeLio.VelveMex
+    Friend WithEvents btnWWW As GalteZa.DLAlphaButton
+    Friend WithEvents btnTwitter As GalteZa.DLAlphaButton
+    Friend WithEvents btnEmail As GalteZa.DLAlphaButton
+    Friend WithEvents btnGooglePlus As GalteZa.DLAlphaButton
     Friend WithEvents SendUsFeedbackThoughToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents EmailToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

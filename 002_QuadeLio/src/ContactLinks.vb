@@ -23,6 +23,28 @@ Public Class ContactLinks
             btnTwitter.AlphaMin = value
         End Set
     End Property
+    Property GradientHighColor As Color
+        Get
+            Return btnWWW.GradientHighColor
+        End Get
+        Set(ByVal value As Color)
+            btnWWW.GradientHighColor = value
+            btnEmail.GradientHighColor = value
+            btnGooglePlus.GradientHighColor = value
+            btnTwitter.GradientHighColor = value
+        End Set
+    End Property
+    Property GradientLowColor As Color
+        Get
+            Return btnWWW.GradientLowColor
+        End Get
+        Set(ByVal value As Color)
+            btnWWW.GradientLowColor = value
+            btnEmail.GradientLowColor = value
+            btnGooglePlus.GradientLowColor = value
+            btnTwitter.GradientLowColor = value
+        End Set
+    End Property
 
     Sub New()
         ' This call is required by the designer.

@@ -30,6 +30,16 @@ Public Class DLLogger
         LogSeverity_Information = 2
         LogSeverity_Verbose = 1
         LogSeverity_Custom = 5
+        ' The names the program uses, as aliases of the values above.
+        Debug = LogSeverity_Verbose
+        Debug2 = LogSeverity_Verbose
+        Info = LogSeverity_Information
+        Info4 = LogSeverity_Information
+        Warning = LogSeverity_Warning
+        [Error] = LogSeverity_Error
+        Error8 = LogSeverity_Error
+        Error16 = LogSeverity_Error
+        Critical = LogSeverity_Error
     End Enum
 
     ''' <summary>
@@ -45,6 +55,19 @@ Public Class DLLogger
         LogToConsole = 16
         LogToExternalLogger = 32
     End Enum
+    ''' <summary>
+    ''' Names the program gives LogType: both mean a log file only.
+    ''' </summary>
+    Enum LogType_Enum
+        FileOnly = LogDataType_Enum.LogToFile
+    End Enum
+    Enum LoggerType_Enum
+        DL_FILELOGGER = LogDataType_Enum.LogToFile
+    End Enum
+    ''' <summary>
+    ''' The pipe of an external logger service, kept for the program's settings.
+    ''' </summary>
+    Public Property PipeName As String
 
     Dim ExternalLogger As Object
     Public Property logFilename As String

@@ -61,14 +61,14 @@ Partial Public Class SqlLib
     End Property
     Private Function findFileInPathEnvironment(ByVal fileToFind As String) As String()
         Dim ar(-1) As String
-        Dim patharray = Split(Environment.GetEnvironmentVariable("PATH"), ";")
+        Dim patharray = Split(Environment.GetEnvironmentVariable("PATH"), IO.Path.PathSeparator)
         Dim counter As Integer = 0
         ' Returns full paths in PATH order, one per matching entry. The result is an empty array
         ' when no entry holds the file.
         For Each p In patharray
-            If File.Exists(p & "\" & fileToFind) Then
+            If File.Exists(Path.Combine(p, fileToFind)) Then
                 ReDim Preserve ar(counter)
-                ar.SetValue(p & "\" & fileToFind, counter)
+                ar.SetValue(Path.Combine(p, fileToFind), counter)
                 counter += 1
             End If
         Next

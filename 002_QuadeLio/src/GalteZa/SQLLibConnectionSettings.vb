@@ -14,10 +14,15 @@ Public Class SQLLibConnectionSettings
         Server_Type_Oracle = 4
         Server_Type_MongoDB = 22
         Server_Type_NuoDB = 33
+        ' Names the program uses, as aliases of the values above.
+        SQL_Server = Server_Type_SQLServer
+        DATABASE_ENGINE = Server_Type_SQLServer
     End Enum
     Public Enum Authentication_Type_Enum
         Authentication_Type_Windows = 1
         Authentication_Type_SQL = 2
+        Sql_Authentication = Authentication_Type_SQL
+        SQL_Server_Authentication = Authentication_Type_SQL
     End Enum
     Public Enum Server_Protocol_Enum
         adProtocolDefault = 0
@@ -27,6 +32,8 @@ Public Class SQLLibConnectionSettings
         adProtocolBanyanVines = 4
         adProtocolMultiProtocol = 5
         adProtocolSharedMemory = 6
+        TCP_IP = adProtocolTCPIP
+        TCPIP = adProtocolTCPIP
     End Enum
 
     ''' <summary>
@@ -97,6 +104,22 @@ Public Class SQLLibConnectionSettings
         Set(value As String)
             If _Password <> value Then
                 _Password = value
+                IsDirty = True
+            End If
+        End Set
+    End Property
+
+    Private _Server_Port As Integer
+    ''' <summary>
+    ''' The server's TCP port; 0 means the default port.
+    ''' </summary>
+    Public Property Server_Port As Integer
+        Get
+            Return _Server_Port
+        End Get
+        Set(value As Integer)
+            If _Server_Port <> value Then
+                _Server_Port = value
                 IsDirty = True
             End If
         End Set

@@ -67,7 +67,7 @@ Partial Public Class SqlLib
         End If
 
         With Settings
-            stOut = Replace(stOut, "{ServerName}", If(.useDAC, "admin:", "") & .Server_Address)
+            stOut = Replace(stOut, "{ServerName}", If(.useDAC, "admin:", "") & .Server_Address & If(.Server_Port > 0, "," & .Server_Port, ""))
             stOut = Replace(stOut, "{DatabaseName}", If(useDefaultDatabase, .Database, "master"))
             stOut = Replace(stOut, "{Username}", .Username)
             stOut = Replace(stOut, "{Password}", .Password)

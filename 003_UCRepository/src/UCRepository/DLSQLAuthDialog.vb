@@ -53,6 +53,7 @@ Public Class DLSQLAuthDialog
         DialogType_MySQL
         DialogType_PostgreSQL
         DialogType_Oracle
+        OpenDataType
     End Enum
     Private _DialogType As DialogTypeEnum = DialogTypeEnum.DialogType_SQLServer
     Private _ShowServerType As Boolean = True

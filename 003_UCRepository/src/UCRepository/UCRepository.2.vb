@@ -169,7 +169,7 @@ Partial Public Class UCRepository
         Get
             Dim s As String = Nothing
             If TreeView1.SelectedNode Is Nothing = False AndAlso TreeView1.SelectedNode.ImageKey.Contains("Group") Then
-                s = CStr(TreeView1.SelectedNode.Tag)
+                s = Replace(CStr(TreeView1.SelectedNode.Tag), "/hl/", "")
             End If
             Return s
         End Get
@@ -267,7 +267,7 @@ Partial Public Class UCRepository
     Private WithEvents mAllServerStatus As GalteZa.SQLLibMultiplier
     Private WithEvents mAllServerVersions As GalteZa.SQLLibMultiplier
 
-    Private WithEvents ConfigForm As frmRepositoryConfigHost
+    Private WithEvents ConfigForm As New frmRepositoryConfigHost
 
 
     Private Sub UCRepository_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed

@@ -219,7 +219,7 @@ Partial Public Class UCRepository
         ' Only group nodes built from DT_Groups have the group name in Tag. A server at the root
         ' has no parent, so nothing is unassigned.
         If TreeView1.SelectedNode.Parent IsNot Nothing Then
-            Dim thisGroupName As String = TreeView1.SelectedNode.Parent.Tag
+            Dim thisGroupName As String = Replace(CStr(TreeView1.SelectedNode.Parent.Tag), "/hl/", "")
             _RepositoryItems.serverGroupUnassign(selectedServer, thisGroupName)
         End If
     End Sub
@@ -652,6 +652,16 @@ Partial Public Class UCRepository
         ' _RepositoryItems is declared WithEvents (it has Handles clauses), so assigning it here
         ' hooks the repository event handlers.
         _RepositoryItems = New GalteZa.DLRepositoryCollection
+    End Sub
+
+    ''' <summary>
+    ''' For a host without the repository window: the screens write to logger and read and keep
+    ''' their values in registry.
+    ''' </summary>
+    Public Sub New(ByVal logger As GalteZa.DLLogger, ByVal registry As GalteZa.DLRegistry)
+        Me.New()
+        InitLog(logger)
+        Reg = registry
     End Sub
 
     Public Function DeployRepositoryDatabase(ConnLib As GalteZa.SqlLib) As Boolean

@@ -453,7 +453,7 @@ Partial Public Class UCRepository
 
             If tempSql IsNot Nothing Then
 
-                ShellString = tempSql.getSSMSLaunchString
+                ShellString = Join(tempSql.getSSMSLaunchString, " ")
                 If ShellString <> "" Then
                     ' Wait is False, so the UI thread does not block while the tool runs. An empty
                     ' launch string starts nothing.

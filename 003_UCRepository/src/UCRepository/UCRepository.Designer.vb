@@ -35,7 +35,7 @@ Partial Class UCRepository
     Friend WithEvents lblNumSearchResults As System.Windows.Forms.Label
     Friend WithEvents btnSearchNavigateNext As DLAlphaButton
     Friend WithEvents btnSearchNavigatePrev As DLAlphaButton
-    Friend WithEvents TreeView1 As Global.UCRepository.GalteZa.UserControls.DLTreeViewExtender
+    Friend WithEvents TreeView1 As GalteZa.UserControls.DLTreeViewExtender
     Friend WithEvents txtMouseXY As System.Windows.Forms.TextBox
     Friend WithEvents DlIntellisenseBox1 As DLIntellisenseBox
     Friend WithEvents pLowerStats As System.Windows.Forms.Panel

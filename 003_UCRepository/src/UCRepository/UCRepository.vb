@@ -29,7 +29,7 @@ Partial Public Class UCRepository
     Private Background2Complete As Boolean
     Private DTIsReady As Boolean
     Private _UseDynamicFonts As Boolean
-    Private _DLCommon As Global.UCRepository.GalteZa.Common.DLCommonFunctions
+    Private _DLCommon As GalteZa.Common.DLCommonFunctions
     Private _showLowerStats As Boolean
     Private DT As System.Data.DataTable
     Private DT_Groups As System.Data.DataTable
@@ -37,7 +37,7 @@ Partial Public Class UCRepository
     Private DT_ServersByStatus As System.Data.DataTable
     Private _ThemeColor1 As System.Drawing.Color
     Private _ThemeColor2 As System.Drawing.Color
-    Private FX As Global.UCRepository.GalteZa.Effects.DLEffects
+    Private FX As GalteZa.Effects.DLEffects
     Private AnimationStyle As AnimationStyleEnum
 
     ''' <summary>

@@ -24,15 +24,15 @@ Partial Class UCRepositoryConfig
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Dim SqlConnectionSettings1 As UCRepository.GalteZa.SQLLibConnectionSettings = New UCRepository.GalteZa.SQLLibConnectionSettings()
-        Dim DLLogger2 As UCRepository.GalteZa.DLLogger = New UCRepository.GalteZa.DLLogger()
+        Dim SqlConnectionSettings1 As GalteZa.SQLLibConnectionSettings = New GalteZa.SQLLibConnectionSettings()
+        Dim DLLogger2 As GalteZa.DLLogger = New GalteZa.DLLogger()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.lblLastConnectionAttemptStatus = New System.Windows.Forms.Label()
-        Me.btnCancel = New MRG.Controls.UI.DLAlphaButton()
-        Me.btnSave = New MRG.Controls.UI.DLAlphaButton()
-        Me.DlWindowTitle1 = New MRG.Controls.UI.DLWindowTitle()
-        Me.DlsqlAuthDialog1 = New UCRepository.DLSQLAuthDialog()
-        Me.btnCreateRepository = New MRG.Controls.UI.DLAlphaButton()
+        Me.btnCancel = New DLAlphaButton()
+        Me.btnSave = New DLAlphaButton()
+        Me.DlWindowTitle1 = New DLWindowTitle()
+        Me.DlsqlAuthDialog1 = New DLSQLAuthDialog()
+        Me.btnCreateRepository = New DLAlphaButton()
         Me.chkInstantGroups = New System.Windows.Forms.CheckBox()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.SuspendLayout()
@@ -191,7 +191,7 @@ Partial Class UCRepositoryConfig
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.DlsqlAuthDialog1.BackColor = System.Drawing.Color.Transparent
         SqlConnectionSettings1.AsyncConnection = True
-        SqlConnectionSettings1.Authentication_Type = UCRepository.GalteZa.SQLLibConnectionSettings.Authentication_Type_Enum.Authentication_Type_Windows
+        SqlConnectionSettings1.Authentication_Type = GalteZa.SQLLibConnectionSettings.Authentication_Type_Enum.Authentication_Type_Windows
         SqlConnectionSettings1.ConnectionTimeout = 10
         SqlConnectionSettings1.Database = "master"
         SqlConnectionSettings1.Encrypt = False
@@ -199,8 +199,8 @@ Partial Class UCRepositoryConfig
         SqlConnectionSettings1.Password = ""
         SqlConnectionSettings1.QueryTimeout = 60
         SqlConnectionSettings1.Server_Address = Nothing
-        SqlConnectionSettings1.Server_Protocol = UCRepository.GalteZa.SQLLibConnectionSettings.Server_Protocol_Enum.adProtocolDefault
-        SqlConnectionSettings1.Server_Type = UCRepository.GalteZa.SQLLibConnectionSettings.Server_Type_Enum.Server_Type_SQLServer
+        SqlConnectionSettings1.Server_Protocol = GalteZa.SQLLibConnectionSettings.Server_Protocol_Enum.adProtocolDefault
+        SqlConnectionSettings1.Server_Type = GalteZa.SQLLibConnectionSettings.Server_Type_Enum.Server_Type_SQLServer
         SqlConnectionSettings1.Use_Mars = False
         SqlConnectionSettings1.useDAC = False
         SqlConnectionSettings1.Username = ""
@@ -208,14 +208,14 @@ Partial Class UCRepositoryConfig
         Me.DlsqlAuthDialog1.DatabaseLabelValue = "&Database:"
         Me.DlsqlAuthDialog1.DatabaseSelectionEnabled = False
         Me.DlsqlAuthDialog1.defaultDatabase = Nothing
-        Me.DlsqlAuthDialog1.DialogType = UCRepository.DLSQLAuthDialog.DialogTypeEnum.DialogType_SQLServer
+        Me.DlsqlAuthDialog1.DialogType = DLSQLAuthDialog.DialogTypeEnum.DialogType_SQLServer
         Me.DlsqlAuthDialog1.Font = New System.Drawing.Font("Calibri", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.DlsqlAuthDialog1.Location = New System.Drawing.Point(10, 43)
-        DLLogger2.Default_Severity = UCRepository.GalteZa.DLLogger.LogSeverity_Enum.LogSeverity_Information
+        DLLogger2.Default_Severity = GalteZa.DLLogger.LogSeverity_Enum.LogSeverity_Information
         DLLogger2.logfileMaxSizeK = CType(10240, Long)
         DLLogger2.logFilename = Nothing
         DLLogger2.LogToTableDBSettings = Nothing
-        DLLogger2.LogType = UCRepository.GalteZa.DLLogger.LogDataType_Enum.LogNULL
+        DLLogger2.LogType = GalteZa.DLLogger.LogDataType_Enum.LogNULL
         DLLogger2.RaiseListViewWriteEvent = False
         Me.DlsqlAuthDialog1.LoggerObject = DLLogger2
         Me.DlsqlAuthDialog1.Name = "DlsqlAuthDialog1"
@@ -302,13 +302,13 @@ Partial Class UCRepositoryConfig
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents DlsqlAuthDialog1 As UCRepository.DLSQLAuthDialog
-    Friend WithEvents DlWindowTitle1 As MRG.Controls.UI.DLWindowTitle
-    Friend WithEvents btnSave As MRG.Controls.UI.DLAlphaButton
-    Friend WithEvents btnCancel As MRG.Controls.UI.DLAlphaButton
+    Friend WithEvents DlsqlAuthDialog1 As DLSQLAuthDialog
+    Friend WithEvents DlWindowTitle1 As DLWindowTitle
+    Friend WithEvents btnSave As DLAlphaButton
+    Friend WithEvents btnCancel As DLAlphaButton
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents lblLastConnectionAttemptStatus As System.Windows.Forms.Label
-    Friend WithEvents btnCreateRepository As MRG.Controls.UI.DLAlphaButton
+    Friend WithEvents btnCreateRepository As DLAlphaButton
     Friend WithEvents chkInstantGroups As CheckBox
     Friend WithEvents ToolTip1 As ToolTip
 End Class

@@ -41,7 +41,7 @@ Partial Class frmRepositoryMain
         Me.UcRepository1.BackColor = System.Drawing.Color.Transparent
         Me.UcRepository1.closeButtonVisible = True
         SQLLibConnectionSettings1.AsyncConnection = True
-        SQLLibConnectionSettings1.Authentication_Type = Global.UCRepository.GalteZa.SQLLibConnectionSettings.Authentication_Type_Enum.Authentication_Type_Windows
+        SQLLibConnectionSettings1.Authentication_Type = GalteZa.SQLLibConnectionSettings.Authentication_Type_Enum.Authentication_Type_Windows
         SQLLibConnectionSettings1.ConnectionTimeout = 5
         SQLLibConnectionSettings1.Database = "master"
         SQLLibConnectionSettings1.Encrypt = False
@@ -49,8 +49,8 @@ Partial Class frmRepositoryMain
         SQLLibConnectionSettings1.Password = ""
         SQLLibConnectionSettings1.QueryTimeout = 60
         SQLLibConnectionSettings1.Server_Address = Nothing
-        SQLLibConnectionSettings1.Server_Protocol = Global.UCRepository.GalteZa.SQLLibConnectionSettings.Server_Protocol_Enum.adProtocolDefault
-        SQLLibConnectionSettings1.Server_Type = Global.UCRepository.GalteZa.SQLLibConnectionSettings.Server_Type_Enum.Server_Type_SQLServer
+        SQLLibConnectionSettings1.Server_Protocol = GalteZa.SQLLibConnectionSettings.Server_Protocol_Enum.adProtocolDefault
+        SQLLibConnectionSettings1.Server_Type = GalteZa.SQLLibConnectionSettings.Server_Type_Enum.Server_Type_SQLServer
         SQLLibConnectionSettings1.Use_Mars = False
         SQLLibConnectionSettings1.useDAC = False
         SQLLibConnectionSettings1.Username = ""
@@ -65,7 +65,7 @@ Partial Class frmRepositoryMain
         Me.UcRepository1.Moveable = True
         Me.UcRepository1.Name = "UcRepository1"
         DLRepositoryCollection1.ConnectionSettings = SQLLibConnectionSettings1
-        DLRepositoryCollection1.Source_Type = Global.UCRepository.GalteZa.DLRepositoryCollection.Repository_Source_Type_Enum.Repository_Source_Type_Database
+        DLRepositoryCollection1.Source_Type = GalteZa.DLRepositoryCollection.Repository_Source_Type_Enum.Repository_Source_Type_Database
         DLRepositoryCollection1.XMLFileLocation = ""
         Me.UcRepository1.RepositoryItems = DLRepositoryCollection1
         Me.UcRepository1.showLowerStats = True

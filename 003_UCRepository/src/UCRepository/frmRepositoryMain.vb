@@ -47,6 +47,14 @@ Public Class frmRepositoryMain
 
     End Sub
 
+    ''' <summary>
+    ''' The repository screens write to logger.
+    ''' </summary>
+    Public Sub New(ByVal logger As GalteZa.DLLogger)
+        Me.New()
+        InitLog(logger)
+    End Sub
+
 
     ''' <summary>
     ''' The control's close button disposes the whole host window.
@@ -94,7 +102,13 @@ Public Class frmRepositoryMain
     Private Sub UcRepository1_RepositoryItemSelected(ByVal ItemType As GalteZa.DLRepositoryCollection.RepositoryType_Enum, ByVal ServerDetails As GalteZa.Interfaces.DLGlobalInterfaces.IRepositoryServer, ByVal GroupDetails As GalteZa.Interfaces.DLGlobalInterfaces.IRepositoryGroup) Handles UcRepository1.RepositoryItemSelected
         ' GroupDetails is not passed on; subscribers always receive Nothing for it.
         RaiseEvent RepositoryItemSelected(ItemType, ServerDetails, Nothing)
+        RaiseEvent RepositoryItemsSelected(ItemType, New List(Of GalteZa.Interfaces.DLGlobalInterfaces.IRepositoryServer) From {ServerDetails})
     End Sub
+
+    ''' <summary>
+    ''' The picked servers as a list (the tree picks one at a time), after RepositoryItemSelected.
+    ''' </summary>
+    Public Event RepositoryItemsSelected(ByVal ItemType As GalteZa.DLRepositoryCollection.RepositoryType_Enum, ByVal ServersDetails As List(Of GalteZa.Interfaces.DLGlobalInterfaces.IRepositoryServer))
 
     Private Sub frmMain_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         Me.Text = ""

@@ -147,7 +147,7 @@ Public Class ucServerInfo
         If sqlControl IsNot Nothing Then
             ' The status is read again right after this call. If it is not Online by then, nothing
             ' loads and the labels keep "N/A" until Refresh.
-            If sqlControl.CurrentConnectionStatus = SqlLib.Connection_Status_Enum.Connection_Status_Unknown Then
+            If sqlControl.CurrentConnectionStatus = SqlLib.Connection_Status_Enum.Connection_Status_Unknown Or sqlControl.CurrentConnectionStatus = SqlLib.Connection_Status_Enum.Connection_Status_Init Then
                 sqlControl.ValidateConnectionStatusAsync()
             End If
 

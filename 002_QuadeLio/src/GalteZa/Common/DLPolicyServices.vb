@@ -4,7 +4,7 @@ Option Explicit On
 Namespace GalteZa.Common
 Public Class DLPolicyServices
 
-    Private MyLogger As New DLLogger
+    Public MyLogger As New DLLogger
     Private MyCommon As New DLCommonFunctions
 
     Public Property LoggerObject() As DLLogger

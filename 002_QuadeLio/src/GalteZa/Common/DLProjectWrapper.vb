@@ -3,10 +3,28 @@ Namespace GalteZa.Common
 Public Class DLProjectWrapper
     Public Property myLogger As DLLogger
     ''' <summary>
-    ''' Unlike DLLogger.ReportError, the severity can be overridden and extraInfo is appended on a
-    ''' new line. Nothing is logged when myLogger is Nothing.
+    ''' The program's registry values, set by InitReg.
     ''' </summary>
-    Public Sub ReportError(ByVal ex As Exception, Optional ByVal sName As String = "", Optional ByVal overrideDefaultSeverity As DLLogger.LogSeverity_Enum = DLLogger.LogSeverity_Enum.LogSeverity_Error, Optional ByVal includeMsgBox As Boolean = False, Optional ByVal extraInfo As String = Nothing)
+    Public Property Reg As DLRegistry
+    ''' <summary>
+    ''' The value under a product's key that holds its executable (read by DLProductInfo).
+    ''' </summary>
+    Public Const ExecutablePathValue As String = "ExecutablePath"
+
+    ''' <summary>
+    ''' Opens the registry values of appName and records exePath there, so other products can find
+    ''' this one.
+    ''' </summary>
+    Public Sub InitReg(ByVal appName As String, Optional ByVal exePath As String = "")
+        Reg = New DLRegistry With {.AppName = appName, .LoggerObject = myLogger}
+        If exePath <> "" Then Reg.SetValue(ExecutablePathValue, exePath, Microsoft.Win32.RegistryValueKind.String)
+    End Sub
+    ''' <summary>
+    ''' Unlike DLLogger.ReportError, the severity can be overridden and extraInfo is appended on a
+    ''' new line; includeStackTrace appends the exception's stack trace as well. Nothing is logged
+    ''' when myLogger is Nothing.
+    ''' </summary>
+    Public Sub ReportError(ByVal ex As Exception, Optional ByVal sName As String = "", Optional ByVal overrideDefaultSeverity As DLLogger.LogSeverity_Enum = DLLogger.LogSeverity_Enum.LogSeverity_Error, Optional ByVal includeMsgBox As Boolean = False, Optional ByVal extraInfo As String = Nothing, Optional ByVal includeStackTrace As Boolean = False)
         Dim sErr As String = ""
         If sName = "" Then sName = ex.Source
         If sName <> "" Then sErr += sName + "."
@@ -14,6 +32,7 @@ Public Class DLProjectWrapper
         If extraInfo IsNot Nothing Then
             sErr += vbCrLf + extraInfo
         End If
+        If includeStackTrace Then sErr += vbCrLf + ex.StackTrace
         If myLogger IsNot Nothing Then myLogger.WriteToLog(sErr.ToString, overrideDefaultSeverity, ex.Source)
         If includeMsgBox = True Then
             MsgBox(sErr, MsgBoxStyle.Critical)

@@ -1,24 +1,8 @@
 Option Compare Text
 
-Namespace UCRepositoryWrapper
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Namespace UCRepository
 Partial Class UCRepository
     Inherits System.Windows.Forms.UserControl
-
-    'UserControl overrides dispose to clean up the component list.
-    <System.Diagnostics.DebuggerNonUserCode()> _
-    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        Try
-            If disposing AndAlso components IsNot Nothing Then
-                components.Dispose()
-            End If
-        Finally
-            MyBase.Dispose(disposing)
-        End Try
-    End Sub
-
-    'Required by the Windows Form Designer
-    Private components As System.ComponentModel.IContainer
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -50,24 +34,24 @@ Partial Class UCRepository
         Me.PropertiesToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.gMainPanel = New Ascend.Windows.Forms.GradientPanel()
-        Me.TreeView1 = New UCRepositoryWrapper.DLTreeViewExtender()
-        Me.btnMore = New UCRepositoryWrapper.DLAlphaButton()
+        Me.TreeView1 = New DLTreeViewExtender()
+        Me.btnMore = New DLAlphaButton()
         Me.cMenu_More = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.mnuRepositoryConfiguration = New System.Windows.Forms.ToolStripMenuItem()
-        Me.DlAlphaButton2 = New UCRepositoryWrapper.DLAlphaButton()
-        Me.btnDelete = New UCRepositoryWrapper.DLAlphaButton()
-        Me.btnEditServer = New UCRepositoryWrapper.DLAlphaButton()
+        Me.DlAlphaButton2 = New DLAlphaButton()
+        Me.btnDelete = New DLAlphaButton()
+        Me.btnEditServer = New DLAlphaButton()
         Me.gLoading = New MRG.Controls.UI.LoadingCircle()
-        Me.DlWindowResizer1 = New UCRepositoryWrapper.DLWindowResizer()
+        Me.DlWindowResizer1 = New DLWindowResizer()
         Me.pSearchPanel = New System.Windows.Forms.Panel()
-        Me.btnSearchNavigatePrev = New UCRepositoryWrapper.DLAlphaButton()
+        Me.btnSearchNavigatePrev = New DLAlphaButton()
         Me.txtSuperSearch = New System.Windows.Forms.TextBox()
-        Me.btnSearchNavigateNext = New UCRepositoryWrapper.DLAlphaButton()
+        Me.btnSearchNavigateNext = New DLAlphaButton()
         Me.lblNumSearchResults = New System.Windows.Forms.Label()
         Me.lblSearch = New System.Windows.Forms.Label()
         Me.ToolTip2 = New System.Windows.Forms.ToolTip(Me.components)
-        Me.btnAddGroup = New UCRepositoryWrapper.DLAlphaButton()
-        Me.btnAddServer = New UCRepositoryWrapper.DLAlphaButton()
+        Me.btnAddGroup = New DLAlphaButton()
+        Me.btnAddServer = New DLAlphaButton()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.txtMouseXY = New System.Windows.Forms.TextBox()
         Me.pLowerStats = New System.Windows.Forms.Panel()
@@ -79,13 +63,17 @@ Partial Class UCRepository
         Me.Label3 = New System.Windows.Forms.Label()
         Me.pbProgress = New System.Windows.Forms.ProgressBar()
         Me.LoadingCircle2 = New MRG.Controls.UI.LoadingCircle()
-        Me.btnZoomOut = New UCRepositoryWrapper.DLAlphaButton()
-        Me.DlIntellisenseBox1 = New UCRepositoryWrapper.DLIntellisenseBox()
-        Me.btnZoomIn = New UCRepositoryWrapper.DLAlphaButton()
-        Me.DlWindowTitle1 = New UCRepositoryWrapper.DLWindowTitle()
-        Me.DlAlphaButton1 = New UCRepositoryWrapper.DLAlphaButton()
+        Me.btnZoomOut = New DLAlphaButton()
+        Me.DlIntellisenseBox1 = New DLIntellisenseBox()
+        Me.btnZoomIn = New DLAlphaButton()
+        Me.DlWindowTitle1 = New DLWindowTitle()
+        Me.DlAlphaButton1 = New DLAlphaButton()
         Me.BackgroundWorker2_VersionStatus = New System.ComponentModel.BackgroundWorker()
         Me.ServerInfoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ConnectWithToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.cMenu_Connect_RDP = New System.Windows.Forms.ToolStripMenuItem()
+        Me.cMenu_Connect_SSMS = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ProfilerToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnu_Repository_Main.SuspendLayout()
         Me.cMenu_Tree.SuspendLayout()
         Me.gMainPanel.SuspendLayout()
@@ -144,7 +132,7 @@ Partial Class UCRepository
         '
         Me.cMenu_Tree.BackColor = System.Drawing.SystemColors.Control
         Me.cMenu_Tree.Font = New System.Drawing.Font("Calibri", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.cMenu_Tree.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.cMenu_Server, Me.cMenu_Group, Me.ToolStripMenuItem4, Me.AddNewServerToolStripMenuItem, Me.mnuAssignServerToGroup, Me.mnuUnassignServerFromGroup, Me.DeleteServerToolStripMenuItem, Me.ToolStripMenuItem3, Me.ServerInfoToolStripMenuItem, Me.PropertiesToolStripMenuItem})
+        Me.cMenu_Tree.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.cMenu_Server, Me.cMenu_Group, Me.ConnectWithToolStripMenuItem, Me.ToolStripMenuItem4, Me.AddNewServerToolStripMenuItem, Me.mnuAssignServerToGroup, Me.mnuUnassignServerFromGroup, Me.DeleteServerToolStripMenuItem, Me.ToolStripMenuItem3, Me.ServerInfoToolStripMenuItem, Me.PropertiesToolStripMenuItem})
         Me.cMenu_Tree.Name = "cMenu_Tree"
         Me.cMenu_Tree.Size = New System.Drawing.Size(182, 214)
         '
@@ -159,6 +147,31 @@ Partial Class UCRepository
         Me.cMenu_Group.Name = "cMenu_Group"
         Me.cMenu_Group.Size = New System.Drawing.Size(181, 22)
         Me.cMenu_Group.Text = "Open Group"
+        '
+        'ConnectWithToolStripMenuItem
+        '
+        Me.ConnectWithToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.cMenu_Connect_RDP, Me.cMenu_Connect_SSMS, Me.ProfilerToolStripMenuItem})
+        Me.ConnectWithToolStripMenuItem.Name = "ConnectWithToolStripMenuItem"
+        Me.ConnectWithToolStripMenuItem.Size = New System.Drawing.Size(181, 22)
+        Me.ConnectWithToolStripMenuItem.Text = "Connect with"
+        '
+        'cMenu_Connect_RDP
+        '
+        Me.cMenu_Connect_RDP.Name = "cMenu_Connect_RDP"
+        Me.cMenu_Connect_RDP.Size = New System.Drawing.Size(152, 22)
+        Me.cMenu_Connect_RDP.Text = "RDP"
+        '
+        'cMenu_Connect_SSMS
+        '
+        Me.cMenu_Connect_SSMS.Name = "cMenu_Connect_SSMS"
+        Me.cMenu_Connect_SSMS.Size = New System.Drawing.Size(152, 22)
+        Me.cMenu_Connect_SSMS.Text = "SSMS"
+        '
+        'ProfilerToolStripMenuItem
+        '
+        Me.ProfilerToolStripMenuItem.Name = "ProfilerToolStripMenuItem"
+        Me.ProfilerToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
+        Me.ProfilerToolStripMenuItem.Text = "Profiler"
         '
         'ToolStripMenuItem4
         '
@@ -981,65 +994,6 @@ Partial Class UCRepository
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents Thread_DTLoader As System.ComponentModel.BackgroundWorker
-    Friend WithEvents mnu_Repository_Main As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents mnuMain_Reload As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents DlWindowTitle1 As UCRepositoryWrapper.DLWindowTitle
-    Friend WithEvents BackgroundWorker1_OnlineStatus As System.ComponentModel.BackgroundWorker
-    Friend WithEvents cMenu_Tree As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents cMenu_Server As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents cMenu_Group As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
-    Friend WithEvents DlWindowResizer1 As UCRepositoryWrapper.DLWindowResizer
-    Friend WithEvents pSearchPanel As System.Windows.Forms.Panel
-    Friend WithEvents lblSearch As System.Windows.Forms.Label
-    Friend WithEvents txtSuperSearch As System.Windows.Forms.TextBox
-    Friend WithEvents ToolTip2 As System.Windows.Forms.ToolTip
-    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
-    Friend WithEvents gLoading As MRG.Controls.UI.LoadingCircle
-    Friend WithEvents btnDelete As UCRepositoryWrapper.DLAlphaButton
-    Friend WithEvents btnEditServer As UCRepositoryWrapper.DLAlphaButton
-    Friend WithEvents DlAlphaButton2 As UCRepositoryWrapper.DLAlphaButton
-    Friend WithEvents btnMore As UCRepositoryWrapper.DLAlphaButton
-    Private WithEvents gMainPanel As Ascend.Windows.Forms.GradientPanel
-    Friend WithEvents cMenu_More As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents mnuRepositoryConfiguration As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents PropertiesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents AddNewServerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents DeleteServerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ServerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents GroupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents lblNumSearchResults As System.Windows.Forms.Label
-    Friend WithEvents btnSearchNavigateNext As UCRepositoryWrapper.DLAlphaButton
-    Friend WithEvents btnSearchNavigatePrev As UCRepositoryWrapper.DLAlphaButton
-    Friend WithEvents TreeView1 As UCRepositoryWrapper.DLTreeViewExtender
-    Friend WithEvents txtMouseXY As System.Windows.Forms.TextBox
-    Friend WithEvents DlIntellisenseBox1 As UCRepositoryWrapper.DLIntellisenseBox
-    Friend WithEvents pLowerStats As System.Windows.Forms.Panel
-    Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents lblStatsNumOfServers As System.Windows.Forms.Label
-    Friend WithEvents Label5 As System.Windows.Forms.Label
-    Friend WithEvents DlAlphaButton1 As UCRepositoryWrapper.DLAlphaButton
-    Friend WithEvents btnAddGroup As UCRepositoryWrapper.DLAlphaButton
-    Friend WithEvents mnuAssignServerToGroup As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents EmptyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuUnassignServerFromGroup As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents mnuMain_Configuration As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents pProgressbarPanel As System.Windows.Forms.Panel
-    Friend WithEvents pbProgress As System.Windows.Forms.ProgressBar
-    Friend WithEvents LoadingCircle1 As MRG.Controls.UI.LoadingCircle
-    Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents btnZoomIn As UCRepositoryWrapper.DLAlphaButton
-    Friend WithEvents btnZoomOut As UCRepositoryWrapper.DLAlphaButton
-    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents mnuMain_Version_Disabled As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents LoadingCircle2 As MRG.Controls.UI.LoadingCircle
-    Friend WithEvents btnAddServer As UCRepositoryWrapper.DLAlphaButton
-    Friend WithEvents BackgroundWorker2_VersionStatus As System.ComponentModel.BackgroundWorker
-    Friend WithEvents ServerInfoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 
 End Class
 End Namespace

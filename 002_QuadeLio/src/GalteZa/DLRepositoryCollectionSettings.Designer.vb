@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 
-Namespace UCRepositoryWrapper
+Namespace GalteZa
 <Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(),  _
  Global.System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Editors.SettingsDesigner.SettingsSingleFileGenerator", "10.0.0.0")>  _
 Public NotInheritable Class DLRepositoryCollectionSettings

@@ -1,0 +1,49 @@
+Namespace UCRepository
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmAddNewServerDialog
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.UcRepositoryAddServer1 = New Global.UCRepository.ucRepositoryAddServer()
+        Me.SuspendLayout()
+        '
+        'UcRepositoryAddServer1
+        '
+        Me.UcRepositoryAddServer1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.UcRepositoryAddServer1.Location = New System.Drawing.Point(0, 0)
+        Me.UcRepositoryAddServer1.Name = "UcRepositoryAddServer1"
+        Me.UcRepositoryAddServer1.Size = New System.Drawing.Size(350, 240)
+        Me.UcRepositoryAddServer1.TabIndex = 0
+        '
+        'frmAddNewServerDialog
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(350, 240)
+        Me.Controls.Add(Me.UcRepositoryAddServer1)
+        Me.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
+        Me.Name = "frmAddNewServerDialog"
+        Me.Text = "Server"
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents UcRepositoryAddServer1 As Global.UCRepository.ucRepositoryAddServer
+End Class
+End Namespace
