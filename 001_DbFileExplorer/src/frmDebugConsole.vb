@@ -5,6 +5,7 @@ Public Class frmDebugConsole
 
     Public Sub New()
         InitializeComponent()
+        Location = New Point(0, Screen.PrimaryScreen.WorkingArea.Bottom - Height)
     End Sub
 
 End Class

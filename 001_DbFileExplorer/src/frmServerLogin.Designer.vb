@@ -261,6 +261,7 @@ Partial Class frmServerLogin
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.MaximizeBox = False
+        Me.KeyPreview = True
         Me.Name = "frmServerLogin"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Database Space Explorer - Choose your SQL Server connection"

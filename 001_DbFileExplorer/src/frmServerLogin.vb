@@ -187,7 +187,7 @@ Public Class frmServerLogin
             webClient = New WebBrowser
             webClient.ScriptErrorsSuppressed = True
 
-            Dim webAddress As String = "http://www.vendor.example/app_usage.html?product=" & Replace(Me.ProductName, " ", "")
+            Dim webAddress As String = My.Settings.analyticsPath & "?product=" & Replace(Me.ProductName, " ", "")
 
             webClient.Navigate(webAddress)
             webClient.Refresh(WebBrowserRefreshOption.Completely)

@@ -970,7 +970,9 @@ Public Class Session
     Private Sub DefineProc(mt As Match, lits As List(Of String))
         Dim name = Unbracket(mt.Groups(4).Value)
         Dim ps As New List(Of String)
-        For Each p In SplitTop(mt.Groups(5).Value.Trim().TrimStart("("c).TrimEnd(")"c))
+        Dim plist = mt.Groups(5).Value.Trim()
+        If plist.StartsWith("(") AndAlso plist.EndsWith(")") Then plist = plist.Substring(1, plist.Length - 2)
+        For Each p In SplitTop(plist)
             Dim pm = Regex.Match(p.Trim(), "^(@\w+)\s+(?:AS\s+)?([\w]+(?:\s*\([^)]*\))?)(?:\s*=\s*(.+?))?(\s+OUT(PUT)?|\s+READONLY)?$", RX)
             If pm.Success Then ps.Add(pm.Groups(1).Value & vbTab & If(pm.Groups(3).Success, Unmask(pm.Groups(3).Value.Trim(), lits), ChrW(2)))
         Next

@@ -13,7 +13,12 @@ Public Class MainWindowTests
     End Sub
 
     Private Function OpenMainWindow() As frmMain
-        sqlConn = _server.NewSqlLib()
+        Return OpenMainWindow(_server)
+    End Function
+
+    Friend Shared Function OpenMainWindow(server As StandInServer) As frmMain
+        InitLog()
+        sqlConn = server.NewSqlLib()
         sqlConn.LoggerObject = myLogger
         Dim main As New frmMain
         main.Show()
@@ -23,22 +28,22 @@ Public Class MainWindowTests
         Return main
     End Function
 
-    Private Shared Function AllNodes(nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)
+    Friend Shared Function AllNodes(nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)
         Return nodes.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(AllNodes(n.Nodes)))
     End Function
 
     ''' <summary>Selects the node and lets the tree handle it as a click (its KeyUp does the same).</summary>
-    Private Shared Sub ClickNode(main As frmMain, node As TreeNode)
+    Friend Shared Sub ClickNode(main As frmMain, node As TreeNode)
         main.TreeView1.SelectedNode = node
         GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main.TreeView1, {New KeyEventArgs(Keys.None)})
         Application.DoEvents()
     End Sub
 
-    Private Shared Function Child(parent As TreeNode, startsWith As String) As TreeNode
+    Friend Shared Function Child(parent As TreeNode, startsWith As String) As TreeNode
         Return parent.Nodes.Cast(Of TreeNode).First(Function(n) n.Text.StartsWith(startsWith))
     End Function
 
-    Private Shared Function Root(main As frmMain, startsWith As String) As TreeNode
+    Friend Shared Function Root(main As frmMain, startsWith As String) As TreeNode
         Return main.TreeView1.Nodes.Cast(Of TreeNode).First(Function(n) n.Text.StartsWith(startsWith))
     End Function
 
@@ -118,28 +123,37 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub OpenWith_LaunchesManagementStudioWithTheTablesQuery_AndProfiler()
+    Public Sub OpenWith_LaunchesManagementStudioWithTheTablesQuery_ProfilerAndTheQueryZipper()
         Dim launchers = IO.Path.Combine(RepoRoot(), "stubs", "Launchers", "bin", "Debug", "net48")
         Dim logFile = IO.Path.GetTempFileName()
         Environment.SetEnvironmentVariable("LAUNCHER_LOG", logFile)
         Environment.SetEnvironmentVariable("PATH", launchers & IO.Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+        ' The query zipper records where it is when it runs, as the real one does; the window finds it there.
+        Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(launchers, "SqlTableZip.exe") & """") With {.UseShellExecute = False}).WaitForExit()
         Dim main = OpenMainWindow()
         Dim primary = Child(Child(Root(main, "D:\"), "SalesDb"), "PRIMARY")
         ClickNode(main, primary.Nodes(0))
         Dim customers = AllNodes(primary.Nodes).First(Function(n) n.Text = "Customers")
         ClickNode(main, customers)
-        Dim b = customers.Bounds
-        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main.TreeView1, {New MouseEventArgs(MouseButtons.Right, 1, b.X + 2, b.Y + 2, 0)})
+        RightClickNode(main, customers)
         main.cMenuOpenWithSSMS.PerformClick()
         main.cMenuOpenWithProfiler.PerformClick()
+        main.cMenuBackupWithSqlTableZip.PerformClick()
         Dim sw = Stopwatch.StartNew
-        While IO.File.ReadAllLines(logFile).Length < 2 AndAlso sw.ElapsedMilliseconds < 20000
+        While IO.File.ReadAllLines(logFile).Length < 4 AndAlso sw.ElapsedMilliseconds < 20000
             Threading.Thread.Sleep(100)
         End While
         Dim lines = IO.File.ReadAllLines(logFile)
         Assert.Contains(lines, Function(l) l.StartsWith("Ssms|-S 127.0.0.1," & _server.Port & " -d SalesDb") AndAlso l.Contains("SELECT TOP 100 * FROM SalesDb.dbo.Customers"))
         Assert.Contains(lines, Function(l) l.StartsWith("Profiler|/S 127.0.0.1," & _server.Port))
+        Assert.Contains(lines, Function(l) l.StartsWith("SqlTableZip|/query:SELECT * FROM Customers /backupfile:\Customers.sqz /backupconnectionstringobject:"))
         main.Hide()
+    End Sub
+
+    ''' <summary>Right-clicks the selected node, which sets what the tree's menu acts on.</summary>
+    Friend Shared Sub RightClickNode(main As frmMain, node As TreeNode)
+        Dim b = node.Bounds
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main.TreeView1, {New MouseEventArgs(MouseButtons.Right, 1, b.X + 2, b.Y + 2, 0)})
     End Sub
 
     Private Shared Function RepoRoot(<Runtime.CompilerServices.CallerFilePath> Optional ByVal thisFile As String = "") As String

@@ -22,7 +22,7 @@ Public Class ProgramTests
         Using closer As New Windows.Forms.Timer With {.Interval = 100}
             ' Closes the modal trial message (and the "Trial Expired" message box) as they open.
             AddHandler closer.Tick, Sub()
-                                        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x IsNot login).ToList
+                                        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is frmTrialMessage OrElse x.GetType.Assembly Is GetType(Form).Assembly).ToList
                                             If TypeOf f Is frmTrialMessage Then trialShown = True
                                             f.Close()
                                         Next

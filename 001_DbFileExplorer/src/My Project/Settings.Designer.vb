@@ -44,6 +44,15 @@ Namespace My
             End Get
         End Property
 
+        'The usage page that TouchAnalytics opens: on this machine, never the internet.
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1/app_usage.html")>
+        Public ReadOnly Property analyticsPath() As String
+            Get
+                Return CType(Me("analyticsPath"), String)
+            End Get
+        End Property
+
         'Tables by how often other objects refer to them: foreign keys and dependent objects.
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),
          Global.System.Configuration.DefaultSettingValueAttribute("WITH fk AS (SELECT referenced_object_id AS object_id, COUNT(*) AS ref_fk FROM sys.foreign_keys GROUP BY referenced_object_id), obj AS (SELECT referenced_id AS object_id, COUNT(DISTINCT referencing_id) AS ref_objects FROM sys.sql_expression_dependencies WHERE referenced_id IS NOT NULL GROUP BY referenced_id) SELECT SCHEMA_NAME(t.schema_id) + '.' + t.name AS table_name, ISNULL(fk.ref_fk, 0) + ISNULL(obj.ref_objects, 0) AS score, ISNULL(fk.ref_fk, 0) AS ref_fk, ISNULL(obj.ref_objects, 0) AS ref_objects FROM sys.tables t LEFT JOIN fk ON fk.object_id = t.object_id LEFT JOIN obj ON obj.object_id = t.object_id WHERE ISNULL(fk.ref_fk, 0) + ISNULL(obj.ref_objects, 0) > 0 ORDER BY score DESC, table_name")>

@@ -45,15 +45,18 @@ Public Class SQLLibMultiplier
     Private Function RunOnAll(ByVal answerColumn As String, ByVal answer As Func(Of SqlLib, String)) As DataTable
         Dim dt As New DataTable("SQLLibMultiplier")
         dt.Columns.Add("ServerAddress")
-        dt.Columns.Add("ConnectionStatus")
+        dt.Columns.Add("ConnectionStatus", GetType(SqlLib.Connection_Status_Enum))
         dt.Columns.Add(answerColumn)
         Dim started As New List(Of Threading.Thread)
         For Each s In SQLLibCollection.ToArray
+            ' Building the connection string here loads SqlLib's shared settings on this thread:
+            ' Mono's settings classes fail when several threads load them at once.
+            Dim unused As String = s.ConnectionString
             Dim th As New Threading.Thread(Sub()
                                                Try
                                                    Dim value As String = answer(s)
                                                    SyncLock dt
-                                                       dt.Rows.Add(s.Settings.Server_Address, s.CurrentConnectionStatus.ToString, If(value, ""))
+                                                       dt.Rows.Add(s.Settings.Server_Address, s.CurrentConnectionStatus, If(value, ""))
                                                    End SyncLock
                                                Catch ex As Threading.ThreadAbortException
                                                Catch ex As Exception

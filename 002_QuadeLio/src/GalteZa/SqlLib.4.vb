@@ -6,6 +6,13 @@ Partial Public Class SqlLib
 
     Public Event PermissionWarning()
 
+    ''' <summary>
+    ''' Loads the shared settings once here: their first load is not thread-safe under Mono.
+    ''' </summary>
+    Shared Sub New()
+        Dim loaded As String = Config.SQLConnString_DotNet_SQLAuthentication
+    End Sub
+
     Public Sub New()
         Me.New(New DLLogger)
     End Sub

@@ -6,7 +6,7 @@ replaced, so the script also brings an existing repository up to date.
 RepositoryCacheData counts the changes: Repository_Object 1 = servers, 2 = groups.
 */
 IF OBJECT_ID('repositoryVersion') IS NULL
-    CREATE TABLE repositoryVersion (VersionNumber INT NOT NULL, DeployedOn DATETIME NOT NULL DEFAULT GETDATE())
+    CREATE TABLE repositoryVersion (VersionNumber INT NOT NULL, DeployedOn DATETIME NOT NULL DEFAULT (GETDATE()))
 GO
 INSERT INTO repositoryVersion (VersionNumber) SELECT 1 WHERE NOT EXISTS (SELECT 1 FROM repositoryVersion WHERE VersionNumber = 1)
 GO
@@ -59,7 +59,7 @@ CREATE PROCEDURE groupsLoadAll AS
 GO
 IF OBJECT_ID('serverLoadAllForGroup') IS NOT NULL DROP PROCEDURE serverLoadAllForGroup
 GO
-CREATE PROCEDURE serverLoadAllForGroup @GroupName NVARCHAR(255) AS
+CREATE PROCEDURE serverLoadAllForGroup @GroupName NVARCHAR(255) = NULL AS
     SELECT S.ServerID, S.ServerName AS ServerLogicalName, S.ServerAddress, S.Port, S.ServerType, S.AuthenticationType, S.Username, S.Password, S.DefaultDatabase, S.Encrypt, S.ConnectionTimeout, S.ServerGuid
     FROM Servers S
     INNER JOIN TestBits_Groups_ServersInGroup SG ON SG.ServerID = S.ServerID
@@ -85,7 +85,7 @@ CREATE PROCEDURE serverSave @ServerGuid UNIQUEIDENTIFIER, @ServerName NVARCHAR(2
 GO
 IF OBJECT_ID('serverDelete') IS NOT NULL DROP PROCEDURE serverDelete
 GO
-CREATE PROCEDURE serverDelete @ServerName NVARCHAR(255) AS
+CREATE PROCEDURE serverDelete @ServerName NVARCHAR(255) = NULL AS
     DELETE FROM TestBits_Groups_ServersInGroup WHERE ServerID IN (SELECT ServerID FROM Servers WHERE ServerName = @ServerName)
     DELETE FROM TestBits_Server_Variables WHERE ServerID IN (SELECT ServerID FROM Servers WHERE ServerName = @ServerName)
     DELETE FROM Servers WHERE ServerName = @ServerName
@@ -97,14 +97,14 @@ CREATE PROCEDURE groupLoad @GroupGuid UNIQUEIDENTIFIER = NULL, @GroupName NVARCH
 GO
 IF OBJECT_ID('groupSave') IS NOT NULL DROP PROCEDURE groupSave
 GO
-CREATE PROCEDURE groupSave @GroupGuid UNIQUEIDENTIFIER, @GroupName NVARCHAR(255) AS
+CREATE PROCEDURE groupSave @GroupGuid UNIQUEIDENTIFIER = NULL, @GroupName NVARCHAR(255) = NULL AS
     UPDATE TestBits_Groups SET GroupName = @GroupName WHERE GroupGuid = @GroupGuid
     INSERT INTO TestBits_Groups (GroupGuid, GroupName) SELECT @GroupGuid, @GroupName
     WHERE NOT EXISTS (SELECT 1 FROM TestBits_Groups WHERE GroupGuid = @GroupGuid)
 GO
 IF OBJECT_ID('serverGroupAssign') IS NOT NULL DROP PROCEDURE serverGroupAssign
 GO
-CREATE PROCEDURE serverGroupAssign @ServerName NVARCHAR(255), @GroupName NVARCHAR(255) AS
+CREATE PROCEDURE serverGroupAssign @ServerName NVARCHAR(255) = NULL, @GroupName NVARCHAR(255) = NULL AS
     INSERT INTO TestBits_Groups_ServersInGroup (ServerID, TBGroupID)
     SELECT S.ServerID, G.TBGroupID FROM Servers S, TestBits_Groups G
     WHERE S.ServerName = @ServerName AND G.GroupName = @GroupName
@@ -112,7 +112,7 @@ CREATE PROCEDURE serverGroupAssign @ServerName NVARCHAR(255), @GroupName NVARCHA
 GO
 IF OBJECT_ID('serverGroupUnassign') IS NOT NULL DROP PROCEDURE serverGroupUnassign
 GO
-CREATE PROCEDURE serverGroupUnassign @ServerName NVARCHAR(255), @GroupName NVARCHAR(255) AS
+CREATE PROCEDURE serverGroupUnassign @ServerName NVARCHAR(255) = NULL, @GroupName NVARCHAR(255) = NULL AS
     DELETE FROM TestBits_Groups_ServersInGroup
     WHERE ServerID IN (SELECT ServerID FROM Servers WHERE ServerName = @ServerName)
         AND TBGroupID IN (SELECT TBGroupID FROM TestBits_Groups WHERE GroupName = @GroupName)
