@@ -37,7 +37,7 @@ Partial Public Class UCRepository
     Private DT_ServersByStatus As System.Data.DataTable
     Private _ThemeColor1 As System.Drawing.Color
     Private _ThemeColor2 As System.Drawing.Color
-    Private FX As GalteZa.Effects.DLEffects
+    Private FX As New GalteZa.Effects.DLEffects
     Private AnimationStyle As AnimationStyleEnum
 
     ''' <summary>
