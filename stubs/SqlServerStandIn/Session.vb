@@ -117,7 +117,7 @@ Public Class Session
         Exec("CREATE TABLE IF NOT EXISTS srv.databases(database_id INTEGER PRIMARY KEY, name TEXT COLLATE NOCASE UNIQUE, create_date DATETIME, compatibility_level INT, collation_name TEXT, recovery_model_desc TEXT)")
         Exec("CREATE TABLE IF NOT EXISTS srv.filegroups(database_id INT, data_space_id INT, name TEXT COLLATE NOCASE, is_default BIT)")
         Exec("CREATE TABLE IF NOT EXISTS srv.files(database_id INT, file_id INT, file_guid UNIQUEIDENTIFIER, type INT, data_space_id INT, name TEXT COLLATE NOCASE, physical_name TEXT, size INT, max_size INT, growth INT, is_percent_growth BIT, used_pages INT DEFAULT 0)")
-        Exec("CREATE TABLE IF NOT EXISTS srv.logins(name TEXT COLLATE NOCASE PRIMARY KEY, password TEXT, default_database TEXT, create_date DATETIME)")
+        Exec("CREATE TABLE IF NOT EXISTS srv.logins(name TEXT COLLATE NOCASE PRIMARY KEY, password TEXT, default_database TEXT, create_date DATETIME, is_sysadmin INT DEFAULT 0)")
         Exec("CREATE TABLE IF NOT EXISTS srv.objects(object_id INTEGER PRIMARY KEY, database_id INT, schema_name TEXT, name TEXT COLLATE NOCASE, type TEXT, parent_id INT, index_id INT, is_unique BIT, data_space_id INT, create_date DATETIME, modify_date DATETIME, definition TEXT, params TEXT, body TEXT, rows BIGINT DEFAULT 0, used_pages BIGINT DEFAULT 0)")
         Exec("CREATE TABLE IF NOT EXISTS srv.configurations(name TEXT COLLATE NOCASE PRIMARY KEY, value)")
         If Scalar("SELECT 1 FROM srv.databases WHERE database_id=1") Is Nothing Then
@@ -344,6 +344,8 @@ Public Class Session
         End If
         mt = Regex.Match(s, "^DROP\s+DATABASE\s+" & Ident & "$", RX)
         If mt.Success Then DropDatabase(Unbracket(mt.Groups(1).Value)) : Return
+        mt = Regex.Match(s, "^ALTER\s+SERVER\s+ROLE\s+\[?sysadmin\]?\s+ADD\s+MEMBER\s+" & Ident & "$", RX)
+        If mt.Success Then Exec("UPDATE srv.logins SET is_sysadmin=1 WHERE name=@n", "@n", Unbracket(mt.Groups(1).Value)) : Return
         mt = Regex.Match(s, "^DROP\s+LOGIN\s+" & Ident & "$", RX)
         If mt.Success Then Exec("DELETE FROM srv.logins WHERE name=@n", "@n", Unbracket(mt.Groups(1).Value)) : Return
         mt = Regex.Match(s, "^(CREATE|ALTER)(\s+OR\s+ALTER)?\s+PROC(EDURE)?\s+(\S+)\s*(.*?)\bAS\b(.*)$", RX)
@@ -960,7 +962,7 @@ Public Class Session
         Dim db = Regex.Match(rest, "DEFAULT_DATABASE\s*=\s*" & Ident, RX)
         If create Then
             If Scalar("SELECT 1 FROM srv.logins WHERE name=@n", "@n", name) IsNot Nothing Then Throw New SqlError(15025, 16, "The server principal '" & name & "' already exists.")
-            Exec("INSERT INTO srv.logins VALUES(@n,@p,@d,datetime('now','localtime'))", "@n", name, "@p", If(pw.Success, LitValue(Unmask(pw.Groups(1).Value, lits)), ""), "@d", If(db.Success, Unbracket(db.Groups(1).Value), "master"))
+            Exec("INSERT INTO srv.logins(name, password, default_database, create_date) VALUES(@n,@p,@d,datetime('now','localtime'))", "@n", name, "@p", If(pw.Success, LitValue(Unmask(pw.Groups(1).Value, lits)), ""), "@d", If(db.Success, Unbracket(db.Groups(1).Value), "master"))
         Else
             If pw.Success Then Exec("UPDATE srv.logins SET password=@p WHERE name=@n", "@n", name, "@p", LitValue(Unmask(pw.Groups(1).Value, lits)))
             If db.Success Then Exec("UPDATE srv.logins SET default_database=@p WHERE name=@n", "@n", name, "@p", Unbracket(db.Groups(1).Value))
@@ -1019,6 +1021,11 @@ Public Class Session
 
     ' ---------- rules ----------
     Private Function TryRule(text As String, pars As Dictionary(Of String, Object), o As BatchOutcome, Optional wholeBatch As Boolean = False) As Boolean
+        ' the extended procedures (xp_) are for sysadmins only
+        Dim xp = Regex.Match(text, "^\s*EXEC(UTE)?\s+(\S+\.)?\[?(xp_\w+)", RX)
+        If xp.Success AndAlso Login <> "" AndAlso Scalar("SELECT 1 FROM srv.logins WHERE name=@n AND is_sysadmin=1", "@n", Login) Is Nothing Then
+            Throw New SqlError(229, 14, "The EXECUTE permission was denied on the object '" & xp.Groups(3).Value & "', database 'mssqlsystemresource', schema 'sys'.")
+        End If
         Dim rule = srv.Rules.Find(text, wholeBatch)
         If rule Is Nothing Then Return False
         RefreshCounters()

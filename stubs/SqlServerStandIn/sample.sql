@@ -21,6 +21,7 @@ CREATE DATABASE model ON PRIMARY (NAME = modeldev, FILENAME = 'C:\SQLSystem\mode
 CREATE DATABASE msdb ON PRIMARY (NAME = MSDBData, FILENAME = 'C:\SQLSystem\MSDBData.mdf', SIZE = 16MB)
  LOG ON (NAME = MSDBLog, FILENAME = 'C:\SQLSystem\MSDBLog.ldf', SIZE = 4MB);
 CREATE LOGIN [dbfe] WITH PASSWORD = 'dbfe-Pass1', DEFAULT_DATABASE = [master];
+ALTER SERVER ROLE [sysadmin] ADD MEMBER [dbfe];
 GO
 -- First user database: three data files on two drives in two filegroups, the log on a third drive
 CREATE DATABASE [SalesDb] ON PRIMARY

@@ -96,9 +96,11 @@ Public Class SqlLibQueryTests
         Dim warned As Boolean = False
         AddHandler sql.PermissionWarning, Sub() warned = True
         Assert.NotNull(sql.GetDiskFreeSpace(Nothing))
-        ' Another login of the sample, not allowed to read the drives.
+        ' A login that is no sysadmin may not read the drives.
+        Assert.True(sql.ExecuteCommand("CREATE LOGIN [dbfe_reader] WITH PASSWORD = 'dbfe-Reader1'"))
         sql.Settings.Username = "dbfe_reader"
         sql.Settings.Password = "dbfe-Reader1"
+        sql.Settings.Database = "master"
         Assert.Null(sql.GetDiskFreeSpace(Nothing))
         Assert.IsType(Of SqlClient.SqlException)(sql.LastException)
         Assert.True(warned)
