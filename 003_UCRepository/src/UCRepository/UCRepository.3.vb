@@ -151,6 +151,7 @@ Partial Public Class UCRepository
 
             listResults = TreeView1.FindAll(txtSuperSearch.Text, True, False, True, False, Nothing, True, True, True, True, True, True, False)
             lblNumSearchResults.Text = listResults.Count
+            _NodeNavigator = 0
             TreeView1.Select()
         End If
     End Sub
@@ -484,6 +485,7 @@ Partial Public Class UCRepository
                     End If
                     groupImage = ImageList1.Images("Group_Yellow")
                     groupImage = embedNumberInIcon(DT.Rows.Count, groupImage)
+                    ImageList1.Images.RemoveByKey("Group_All")
                     ImageList1.Images.Add("Group_All", groupImage)
                     node.ImageKey = "Group_All"
                     node.SelectedImageKey = "Group_All"
