@@ -3,12 +3,20 @@ Imports DbFileExplorer
 
 ' The main window's other windows (issue 10), opened from its tree menu against the stand-in.
 Public Class WindowsTests
-    Implements IClassFixture(Of StandInServer)
+    Implements IClassFixture(Of StandInServer), IDisposable
 
     Private ReadOnly _server As StandInServer
 
     Public Sub New(server As StandInServer)
         _server = server
+    End Sub
+
+    ' Closes the windows a test opened, so that their timers stop asking this class's server; the
+    ' main windows stay open, as disposing one ends the program.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) Not TypeOf x Is frmMain).ToList()
+            f.Dispose()
+        Next
     End Sub
 
     Private Shared Function Opened(Of T As Form)() As T
