@@ -12,7 +12,7 @@ Namespace QuadeLio.GalteZa.DLCoreEngineCs
             Registered = 1
         End Enum
 
-        Public Property IsValid As Boolean = False
+        Public ReadOnly Property IsValid As Boolean = False
         Public Property LicenseType As LicenseTypeEnum = LicenseTypeEnum.Trial
         Public Property ExpirationDate As Date = Date.Today
         Public Property Username As String = ""
