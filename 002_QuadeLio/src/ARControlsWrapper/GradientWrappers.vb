@@ -4,22 +4,13 @@ Namespace Global.ARControlsWrapper
 ''' pointer entering, leaving and clicking its image.
 ''' </summary>
 Public Class GradientCaptionWrapper
-    Inherits Ascend.Windows.Forms.GradientCaption
+    Inherits GradientPanelWrapper
 
     Public Event MouseImageClick(ByVal sender As Object, ByVal e As EventArgs)
     Public Event MouseImageEnter()
     Public Event MouseImageLeave()
 
     Private _overImage As Boolean
-
-    Public Property Caption As String
-        Get
-            Return Text
-        End Get
-        Set(ByVal value As String)
-            Text = value
-        End Set
-    End Property
 
     Public Property TextColor As Color
         Get
