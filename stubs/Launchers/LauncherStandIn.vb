@@ -16,7 +16,22 @@ Module LauncherStandIn
         For Each a In args
             If a.EndsWith(".sql", StringComparison.OrdinalIgnoreCase) AndAlso IO.File.Exists(a) Then line &= "|" & IO.File.ReadAllText(a).Replace(vbCr, " ").Replace(vbLf, " ")
         Next
-        IO.File.AppendAllText(logFile, line & Environment.NewLine)
+        ' Programs launched together append under a lock on the log's first byte, one line each.
+        Using fs As New IO.FileStream(logFile, IO.FileMode.OpenOrCreate, IO.FileAccess.Write, IO.FileShare.ReadWrite)
+            Do
+                Try
+                    fs.Lock(0, 1)
+                    Exit Do
+                Catch ex As IO.IOException
+                    Threading.Thread.Sleep(20)
+                End Try
+            Loop
+            fs.Seek(0, IO.SeekOrigin.End)
+            Dim bytes() As Byte = Text.Encoding.UTF8.GetBytes(line & Environment.NewLine)
+            fs.Write(bytes, 0, bytes.Length)
+            fs.Flush()
+            fs.Unlock(0, 1)
+        End Using
         If exe.StartsWith("SqlTableZip", StringComparison.OrdinalIgnoreCase) Then
             Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\GalteZa\SqlTableZip").SetValue("ExecutablePath", IO.Path.GetFullPath(Environment.GetCommandLineArgs()(0)))
         End If
