@@ -136,6 +136,7 @@ Public Class frmServerLogin
         With Me.DlsqlAuthDialog1.ConnectionSettings
             .Server_Type = ServerDetails.serverType
             .Server_Address = ServerDetails.serverAddress
+            .Server_Port = ServerDetails.serverPort
             .Authentication_Type = ServerDetails.AuthenticationType
             .Username = ServerDetails.username
             .Password = ServerDetails.password

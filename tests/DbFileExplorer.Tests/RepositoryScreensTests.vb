@@ -43,7 +43,7 @@ Public Class RepositoryScreensTests
         End Get
     End Property
 
-    Private Sub AddServer(ByVal name As String, ByVal address As String, Optional ByVal user As String = "sa", Optional ByVal password As String = "")
+    Private Sub AddServer(ByVal name As String, ByVal address As String, Optional ByVal user As String = "sa", Optional ByVal password As String = "", Optional ByVal port As String = "")
         Dim dialog As New frmAddNewServerDialog
         dialog.Show()
         With dialog.UcRepositoryAddServer1
@@ -51,6 +51,7 @@ Public Class RepositoryScreensTests
             .enforceInsert = True
             .txtServerName.Text = name
             .txtServerAddress.Text = address
+            .txtPort.Text = port
             .cboAuthentication.SelectedIndex = 1
             .txtUsername.Text = user
             .txtPassword.Text = password
@@ -120,6 +121,28 @@ Public Class RepositoryScreensTests
     End Sub
 
     <Fact>
+    Public Sub ConfigurationRefusesToSaveAServerWithoutARepository()
+        Assert.True(_server.NewSqlLib("DLRepository").ExecuteCommand("DROP TABLE repositoryVersion"))
+        _main.UcRepository1.mnuMain_Configuration.PerformClick()
+        Dim config = Opened(Of frmRepositoryConfigHost)().UcRepositoryConfig1
+        _reg.SetValue("Server_Address", "not saved", Microsoft.Win32.RegistryValueKind.String)
+        Dim messages As Integer = 0
+        Using closer As New Timer With {.Interval = 100}
+            AddHandler closer.Tick, Sub()
+                                        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Assembly Is GetType(Form).Assembly).ToList
+                                            messages += 1
+                                            f.Close()
+                                        Next
+                                    End Sub
+            closer.Start()
+            Click(config.btnSave)
+        End Using
+        Assert.Equal(1, messages)
+        Assert.False(config.IsDisposed)
+        Assert.Equal("not saved", _reg.GetValue("Server_Address", Nothing))
+    End Sub
+
+    <Fact>
     Public Sub ServersAndGroupsAreEditedUnassignedAndDeleted()
         AddServer("Delta", "127.0.0.21")
         AddGroup("Staging")
@@ -179,6 +202,17 @@ Public Class RepositoryScreensTests
         _main.UcRepository1.cMenu_Server.PerformClick()
         Assert.Equal("127.0.0.11,1433", picked.serverAddress)
         Assert.Equal("127.0.0.11,1433", pickedList.Single.serverAddress)
+    End Sub
+
+    <Fact>
+    Public Sub PickedServerReachesTheLogOnWindowWithItsPort()
+        Dim s = _server.NewSqlLib().Settings
+        AddServer("Omega", "127.0.0.1", s.Username, s.Password, _server.Port.ToString)
+        Dim login As New DbFileExplorer.frmServerLogin With {.f = _main}
+        Tree.SelectedNode = ServerNode("<All>", "Omega")
+        _main.UcRepository1.cMenu_Server.PerformClick()
+        Assert.Equal(SqlLib.Connection_Status_Enum.Connection_Status_Online, login.DlsqlAuthDialog1.ConnectionValidate())
+        login.Dispose()
     End Sub
 
     <Fact>
@@ -263,6 +297,19 @@ Public Class RepositoryScreensTests
         Dim again As New DLSQLAuthDialog
         host.Controls.Add(again)
         Assert.Contains(s.Server_Address, again.cboServerName.Items.Cast(Of Object).Select(Function(i) i.ToString))
+        host.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub LogOnPanelConnectsOverTcpIp()
+        Dim host As New Form
+        Dim panel As New DLSQLAuthDialog
+        host.Controls.Add(panel)
+        host.Show()
+        panel.ConnectionSettings = _server.NewSqlLib().Settings
+        panel.ApplySettingsToUI()
+        panel.cboConnectionProtocol.SelectedItem = "TCP/IP"
+        Assert.Equal(SqlLib.Connection_Status_Enum.Connection_Status_Online, panel.ConnectionValidate())
         host.Dispose()
     End Sub
 

@@ -12,6 +12,12 @@ Partial Public Class SQLLibConnectionSettings
         End Get
     End Property
 
+    Private ReadOnly Property IRepositoryServer_serverPort As Integer Implements Interfaces.DLGlobalInterfaces.IRepositoryServer.serverPort
+        Get
+            Return Server_Port
+        End Get
+    End Property
+
     Private ReadOnly Property IRepositoryServer_serverType As Server_Type_Enum Implements Interfaces.DLGlobalInterfaces.IRepositoryServer.serverType
         Get
             Return Server_Type

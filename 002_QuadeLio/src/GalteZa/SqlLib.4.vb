@@ -74,11 +74,13 @@ Partial Public Class SqlLib
         End If
 
         With Settings
-            stOut = Replace(stOut, "{ServerName}", If(.useDAC, "admin:", "") & .Server_Address & If(.Server_Port > 0, "," & .Server_Port, ""))
+            ' SqlClient takes TCP/IP as the data source's "tcp:" prefix (its Network Library keyword is Windows-only).
+            Dim tcp As Boolean = (.Server_Protocol = SQLLibConnectionSettings.Server_Protocol_Enum.adProtocolTCPIP)
+            stOut = Replace(stOut, "{ServerName}", If(.useDAC, "admin:", If(tcp AndAlso provider = EnumSQLServerConnectionStringProvider.ProviderDotNet, "tcp:", "")) & .Server_Address & If(.Server_Port > 0, "," & .Server_Port, ""))
             stOut = Replace(stOut, "{DatabaseName}", If(useDefaultDatabase, .Database, "master"))
             stOut = Replace(stOut, "{Username}", .Username)
             stOut = Replace(stOut, "{Password}", .Password)
-            stOut = Replace(stOut, "{Protocol}", If(.Server_Protocol = SQLLibConnectionSettings.Server_Protocol_Enum.adProtocolTCPIP, "Network Library=DBMSSOCN", ""))
+            stOut = Replace(stOut, "{Protocol}", If(tcp AndAlso provider <> EnumSQLServerConnectionStringProvider.ProviderDotNet, "Network Library=DBMSSOCN", ""))
             stOut = Replace(stOut, "{Mars}", "MultipleActiveResultSets=" & .Use_Mars.ToString)
             stOut = Replace(stOut, "{Timeout}", "Connect Timeout=" & .ConnectionTimeout.ToString)
             stOut = Replace(stOut, "{Encrypt}", "Encrypt=" & .Encrypt.ToString)
@@ -196,7 +198,7 @@ Partial Public Class SqlLib
     End Function
 
     ''' <summary>
-    ''' The first column of the last row, or the rows affected when there is none.
+    ''' The first column of the last row, or Nothing when there is none.
     ''' </summary>
     Public Function ExecuteCommand_GetSingleResult(ByVal sqlText As String, Optional ByVal parameters As Object = Nothing) As Object
         Select Case Settings.Server_Type
@@ -214,7 +216,6 @@ Partial Public Class SqlLib
                     While rd.Read()
                         rVal = rd(0)
                     End While
-                    If rVal Is Nothing Then rVal = rd.RecordsAffected
                 End Using
             End Using
         Catch ex As Exception

@@ -7,6 +7,7 @@ Public Class DLGlobalInterfaces
 
     Public Interface IRepositoryServer
         ReadOnly Property serverAddress As String
+        ReadOnly Property serverPort As Integer
         ReadOnly Property serverType As SQLLibConnectionSettings.Server_Type_Enum
         ReadOnly Property username As String
         ReadOnly Property password As String
