@@ -139,13 +139,19 @@ Public Class MainWindowTests
         main.cMenuOpenWithSSMS.PerformClick()
         main.cMenuOpenWithProfiler.PerformClick()
         main.cMenuBackupWithSqlTableZip.PerformClick()
+        ' A drive's node leaves no database to open in.
+        ClickNode(main, Root(main, "D:"))
+        main.cMenuOpenWithSSMS1.PerformClick()
+        main.cMenuOpenWithProfiler1.PerformClick()
         Dim sw = Stopwatch.StartNew
-        While IO.File.ReadAllLines(logFile).Length < 4 AndAlso sw.ElapsedMilliseconds < 20000
+        While IO.File.ReadAllLines(logFile).Length < 6 AndAlso sw.ElapsedMilliseconds < 20000
             Threading.Thread.Sleep(100)
         End While
         Dim lines = IO.File.ReadAllLines(logFile)
         Assert.Contains(lines, Function(l) l.StartsWith("Ssms|-S 127.0.0.1," & _server.Port & " -d SalesDb") AndAlso l.Contains("SELECT TOP 100 * FROM SalesDb.dbo.Customers"))
         Assert.Contains(lines, Function(l) l.StartsWith("Profiler|/S 127.0.0.1," & _server.Port))
+        Assert.Contains(lines, Function(l) l.StartsWith("Ssms|-S 127.0.0.1," & _server.Port & " -U "))
+        Assert.Contains(lines, Function(l) l.StartsWith("Profiler|/S 127.0.0.1," & _server.Port & " /U "))
         Assert.Contains(lines, Function(l) l.StartsWith("SqlTableZip|/query:SELECT * FROM Customers /backupfile:\Customers.sqz /backupconnectionstringobject:"))
         main.Hide()
     End Sub
