@@ -122,7 +122,7 @@ Public Class Session
         Exec("CREATE TABLE IF NOT EXISTS srv.configurations(name TEXT COLLATE NOCASE PRIMARY KEY, value)")
         If Scalar("SELECT 1 FROM srv.databases WHERE database_id=1") Is Nothing Then
             Dim pages = CLng(Math.Ceiling(New FileInfo(srv.DbFile("master")).Length / 8192.0))
-            Exec("INSERT INTO srv.databases VALUES(1,'master',datetime('now','localtime'),110,'SQL_Latin1_General_CP1_CI_AS','SIMPLE')")
+            Exec("INSERT INTO srv.databases VALUES(1,'master',datetime('now','localtime'),NULL,'SQL_Latin1_General_CP1_CI_AS','SIMPLE')")
             Exec("INSERT INTO srv.filegroups VALUES(1,1,'PRIMARY',1)")
             Exec("INSERT INTO srv.files VALUES(1,1,NEWID(),0,1,'master',@p,@s,-1,10,1,@s)", "@p", srv.DbFile("master"), "@s", pages)
             Exec("INSERT INTO srv.files VALUES(1,2,NEWID(),1,0,'mastlog',@p,@s,-1,10,1,0)", "@p", Path.ChangeExtension(srv.DbFile("master"), ".log"), "@s", pages)
@@ -897,7 +897,7 @@ Public Class Session
         If KnownDb(name) IsNot Nothing Then Throw New SqlError(1801, 16, "Database '" & name & "' already exists. Choose a different database name.")
         Dim id = CLng(Scalar("SELECT IFNULL(MAX(database_id),0)+1 FROM srv.databases"))
         Dim coll = Regex.Match(rest, "\bCOLLATE\s+(\w+)", RX)
-        Exec("INSERT INTO srv.databases VALUES(@i,@n,datetime('now','localtime'),110,@c,'FULL')", "@i", id, "@n", name, "@c", If(coll.Success, coll.Groups(1).Value, "SQL_Latin1_General_CP1_CI_AS"))
+        Exec("INSERT INTO srv.databases VALUES(@i,@n,datetime('now','localtime'),NULL,@c,'FULL')", "@i", id, "@n", name, "@c", If(coll.Success, coll.Groups(1).Value, "SQL_Latin1_General_CP1_CI_AS"))
         Exec("INSERT INTO srv.filegroups VALUES(@d,1,'PRIMARY',1)", "@d", id)
         FileSpecs(id, rest, lits)
         If Scalar("SELECT 1 FROM srv.files WHERE database_id=@d AND type=0", "@d", id) Is Nothing Then AddFile(id, "(NAME=" & name & ")", lits, False, 1)

@@ -77,7 +77,7 @@ CREATE PROCEDURE [dbo].[GetCustomerOrders] @CustomerID INT, @Top INT = 10
 AS
 BEGIN
  SET NOCOUNT ON;
- SELECT TOP (@Top) o.OrderID, o.OrderDate, o.Total FROM [dbo].[Orders] o WHERE o.CustomerID = @CustomerID ORDER BY o.OrderDate DESC;
+ SELECT TOP (@Top) o.OrderID, o.OrderDate, o.Total, c.Name FROM [dbo].[Orders] o JOIN [dbo].[Customers] c ON c.CustomerID = o.CustomerID WHERE o.CustomerID = @CustomerID ORDER BY o.OrderDate DESC;
 END
 GO
 -- Second user database: data on D: and F:, the log on L:

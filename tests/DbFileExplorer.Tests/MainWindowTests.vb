@@ -106,7 +106,8 @@ Public Class MainWindowTests
             ClickNode(main, report)
         Next
         Assert.StartsWith("01: [Orders], 16kb", Child(analysis, "Top 10 Tables by Size").Nodes(0).Text)
-        Assert.StartsWith("01: [dbo.Customers], Score: 1", Child(analysis, "Top Tables by Popularity").Nodes(0).Text)
+        Assert.StartsWith("01: [dbo.Customers], Score: 2, Referencing FK's: 1, Referencing Objects: 1", Child(analysis, "Top Tables by Popularity").Nodes(0).Text)
+        Assert.StartsWith("02: [dbo.Orders], Score: 1, Referencing FK's: 0, Referencing Objects: 1", Child(analysis, "Top Tables by Popularity").Nodes(1).Text)
         Assert.Equal(5, Child(analysis, "Top 10 Tables by Last Read").Nodes.Count)
         main.Hide()
     End Sub
