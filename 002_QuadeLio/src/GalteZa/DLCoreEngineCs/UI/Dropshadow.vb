@@ -55,7 +55,12 @@ Public Class Dropshadow
         Dim wanted = _target.Visible AndAlso _target.WindowState = FormWindowState.Normal
         If wanted AndAlso Not Visible Then
             Me.Show()
-            _target.BringToFront()
+            ' Both are raised once the form's own Show has run: shown from its Load, the form is not on
+            ' screen yet, and raised then it ends behind the window that opened it.
+            _target.BeginInvoke(New MethodInvoker(Sub()
+                                                      BringToFront()
+                                                      _target.BringToFront()
+                                                  End Sub))
         ElseIf Not wanted AndAlso Visible Then
             Hide()
         End If
