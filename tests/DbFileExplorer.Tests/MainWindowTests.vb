@@ -140,7 +140,9 @@ Public Class MainWindowTests
         main.cMenuOpenWithSSMS.PerformClick()
         main.cMenuOpenWithProfiler.PerformClick()
         main.cMenuBackupWithSqlTableZip.PerformClick()
-        ' A drive's node leaves no database to open in.
+        ' A drive's node leaves no database to open in, and this server keeps its port apart, as a repository pick does.
+        sqlConn.Settings.Server_Address = "127.0.0.1"
+        sqlConn.Settings.Server_Port = _server.Port
         ClickNode(main, Root(main, "D:"))
         main.cMenuOpenWithSSMS1.PerformClick()
         main.cMenuOpenWithProfiler1.PerformClick()
