@@ -49,6 +49,13 @@ Partial Public Class SqlLib
     End Function
 
     ''' <summary>
+    ''' The server as SQL Server's tools and SqlClient name it: the address, then ",port" when a port is stored apart.
+    ''' </summary>
+    Private Function ServerAndPort() As String
+        Return Settings.Server_Address & If(Settings.Server_Port > 0, "," & Settings.Server_Port, "")
+    End Function
+
+    ''' <summary>
     ''' Fills the template of the server type from Settings. SQL Server takes the SQL or the
     ''' trusted template of the chosen provider; an empty server address gives "".
     ''' </summary>
@@ -76,7 +83,7 @@ Partial Public Class SqlLib
         With Settings
             ' SqlClient takes TCP/IP as the data source's "tcp:" prefix (its Network Library keyword is Windows-only).
             Dim tcp As Boolean = (.Server_Protocol = SQLLibConnectionSettings.Server_Protocol_Enum.adProtocolTCPIP)
-            stOut = Replace(stOut, "{ServerName}", If(.useDAC, "admin:", If(tcp AndAlso provider = EnumSQLServerConnectionStringProvider.ProviderDotNet, "tcp:", "")) & .Server_Address & If(.Server_Port > 0, "," & .Server_Port, ""))
+            stOut = Replace(stOut, "{ServerName}", If(.useDAC, "admin:", If(tcp AndAlso provider = EnumSQLServerConnectionStringProvider.ProviderDotNet, "tcp:", "")) & ServerAndPort())
             stOut = Replace(stOut, "{DatabaseName}", If(useDefaultDatabase, .Database, "master"))
             stOut = Replace(stOut, "{Username}", .Username)
             stOut = Replace(stOut, "{Password}", .Password)

@@ -428,7 +428,7 @@ Partial Public Class SqlLib
     ''' arguments.
     ''' </summary>
     Public Function GetSSMSLaunchString() As String()
-        Dim args As String = "-S " & Settings.Server_Address & If(Settings.Server_Port > 0, "," & Settings.Server_Port, "") & If(String.IsNullOrEmpty(Settings.Database), "", " -d " & Settings.Database)
+        Dim args As String = "-S " & ServerAndPort() & If(String.IsNullOrEmpty(Settings.Database), "", " -d " & Settings.Database)
         If Settings.Authentication_Type = SQLLibConnectionSettings.Authentication_Type_Enum.Authentication_Type_SQL Then
             args &= " -U " & Settings.Username & " -P " & Settings.Password
         Else
@@ -441,7 +441,7 @@ Partial Public Class SqlLib
     ''' The command line that starts Profiler on the current server and database.
     ''' </summary>
     Public Function GetProfilerLaunchString() As String
-        Dim args As String = "/S " & Settings.Server_Address & If(Settings.Server_Port > 0, "," & Settings.Server_Port, "") & If(String.IsNullOrEmpty(Settings.Database), "", " /D " & Settings.Database)
+        Dim args As String = "/S " & ServerAndPort() & If(String.IsNullOrEmpty(Settings.Database), "", " /D " & Settings.Database)
         If Settings.Authentication_Type = SQLLibConnectionSettings.Authentication_Type_Enum.Authentication_Type_SQL Then
             args &= " /U " & Settings.Username & " /P " & Settings.Password
         Else
