@@ -34,6 +34,7 @@ Public Class DLSQLAuthDialogClass
     ''' Comment straight into these array elements.
     ''' </summary>
     Private Machines() As MasterBrowseList.MACHINE
+    Private ReadOnly _MachineLock As New Object
 
     Public Event ConnectionTestStatusChanged(ByVal ConnectionStatus As GalteZa.SqlLib.Connection_Status_Enum)
 
@@ -172,7 +173,7 @@ Public Class DLSQLAuthDialogClass
 
         ' A StartPoint of 8 drops the first 7 characters before searching.
         If StartPoint > 1 Then
-            stRet = stRet.Remove(0, StartPoint - 1)
+            stRet = stRet.Remove(0, Math.Min(StartPoint - 1, stRet.Length))
         End If
 
         Try
@@ -198,12 +199,15 @@ Public Class DLSQLAuthDialogClass
         Dim sStringRet As String = ""
         Try
             While iCount < Machines.Length
-                If Machines(iCount).Status = 0 Then
+                Dim bTake As Boolean
+                SyncLock _MachineLock
+                    bTake = (Machines(iCount).Status = 0)
+                    If bTake Then Machines(iCount).Status = -1
+                End SyncLock
+                If bTake Then
                     'threading...
-                    Machines(iCount).Status = -1
                     b = MBL.CheckServerPort(Machines(iCount).Name, Machines(iCount).TestedPort, sStringRet)
                     If b Then
-                        Machines(iCount).Status = 1
                         ' A run of 5 characters or fewer is treated as noise. The search is tried
                         ' again from the 8th character, and if that also fails the raw reply is
                         ' kept.
@@ -214,6 +218,7 @@ Public Class DLSQLAuthDialogClass
                         Else
                             Machines(iCount).Comment = sStringRet
                         End If
+                        Machines(iCount).Status = 1
                     Else
                         Machines(iCount).Status = 2
                     End If
