@@ -81,11 +81,11 @@ Public Class DLSQLFileInfo
                         lblRealtimeRead.Text = CStr(Math.Round(r("avg_bytes_read_per_second") / 1024, 3))
                         ' The highest rate is kept only in the label text, so it resets whenever
                         ' the control is rebuilt.
-                        If r("avg_bytes_read_per_second") / 1024 > CLng(lblRealtimeReadMax.Text) Then
+                        If r("avg_bytes_read_per_second") / 1024 > CDbl(lblRealtimeReadMax.Text) Then
                             lblRealtimeReadMax.Text = CStr(Math.Round(r("avg_bytes_read_per_second") / 1024, 3))
                         End If
                         lblRealtimeWrite.Text = CStr(Math.Round(r("avg_bytes_write_per_second") / 1024, 3))
-                        If r("avg_bytes_write_per_second") / 1024 > CLng(lblRealtimeWriteMax.Text) Then
+                        If r("avg_bytes_write_per_second") / 1024 > CDbl(lblRealtimeWriteMax.Text) Then
                             lblRealtimeWriteMax.Text = CStr(Math.Round(r("avg_bytes_write_per_second") / 1024, 3))
                         End If
                     Catch ex As Exception
