@@ -196,7 +196,7 @@ Public Class MasterBrowseList
                 For i As Integer = 0 To entriesread - 1
                     ' Entries lie end to end. With 4-byte pointers sz is 24, so entry 2 starts 48
                     ' bytes in.
-                    ptrMachine = New IntPtr(bufptr.ToInt32 + sz * i)
+                    ptrMachine = New IntPtr(bufptr.ToInt64 + sz * i)
                     svInfo = CType(Marshal.PtrToStructure(ptrMachine, GetType(SERVER_INFO_101)), SERVER_INFO_101)
                     Dim ThisMachine As MACHINE
                     ' Strings are copied out here, because the buffer is freed in Finally.
@@ -246,13 +246,15 @@ Public Class MasterBrowseList
         Try
 
             'get IP address of the server
-            Dim ip As Net.IPAddress
-            Dim hostinfo As Net.IPHostEntry = Net.Dns.GetHostEntry(ServerAddr)
-            If hostinfo.AddressList.Length = 0 Then
-                ip = Net.IPAddress.Parse(ServerAddr) 'to address
-            Else
-                ' Uses the last address the lookup returned.
-                ip = hostinfo.AddressList(hostinfo.AddressList.Length - 1)
+            Dim ip As Net.IPAddress = Nothing
+            If Not Net.IPAddress.TryParse(ServerAddr, ip) Then
+                Dim hostinfo As Net.IPHostEntry = Net.Dns.GetHostEntry(ServerAddr)
+                If hostinfo.AddressList.Length = 0 Then
+                    ip = Net.IPAddress.Parse(ServerAddr) 'to address
+                Else
+                    ' Uses the last address the lookup returned.
+                    ip = hostinfo.AddressList(hostinfo.AddressList.Length - 1)
+                End If
             End If
 
             TCPClient.SendTimeout = 2
@@ -288,6 +290,9 @@ Public Class MasterBrowseList
             ReportError(ex, "MBL.CheckServerPort", GalteZa.DLLogger.LogSeverity_Enum.LogSeverity_Warning)
             bRet = False
         Finally
+            If TCPClient IsNot Nothing Then
+                TCPClient.Close()
+            End If
             TCPClient = Nothing
         End Try
 
