@@ -66,7 +66,7 @@ Public Class frmAbout
 
     Private Sub ver_DownloadCompleted(isSuccess As Boolean) Handles ver.DownloadCompleted
         pbUpgrade.Value = 0
-        If MsgBox("Download completed. Run Update?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+        If isSuccess AndAlso MsgBox("Download completed. Run Update?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Process.Start(ver.LocalFile)
             End
         End If
@@ -79,7 +79,7 @@ Public Class frmAbout
 
     Private Sub BackgroundWorker1_DoWork(sender As Object, e As DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 
-        cVersionCheck.Active = True
+        Me.Invoke(Sub() cVersionCheck.Active = True)
 
         IsUpgradeAvailable = BackgroundCheckForUpgrade()
     End Sub
