@@ -94,12 +94,12 @@ Public Class frmFullFileMap
 				End With
 			End If
 
+		Catch ex As Exception
+			ReportError(ex, "", DLLogger.LogSeverity_Enum.[Error], False, Nothing)
+		Finally
 			PanelRefresh.Visible = False
 			Timer1.Enabled = chkAutoRefresh.Checked
 			btnRefresh.Enabled = True
-
-		Catch ex As Exception
-			ReportError(ex, "", DLLogger.LogSeverity_Enum.[Error], False, Nothing)
 		End Try
 	End Sub
 
