@@ -30,6 +30,11 @@ Partial Public Class frmMain
 
         Dim dGrandTotalMB As Double = 0.0#
         Dim dl As New DLEffects
+        Dim IsFillCompleted As Boolean = False
+
+        If TheTree Is Nothing Then
+            TheTree = TreeView1
+        End If
 
         Try
 
@@ -45,11 +50,6 @@ Partial Public Class frmMain
             lstWaitIcons.Add("wait3_2")
             lstWaitIcons.Add("wait3_3")
             lstWaitIcons.Add("wait3_4")
-
-
-            If TheTree Is Nothing Then
-                TheTree = TreeView1
-            End If
 
             WriteDebug("Filling Tree, Mode:" & FillTreeHierarchy.ToString, LogSeverity_Enum.Debug, "")
 
@@ -281,6 +281,8 @@ Partial Public Class frmMain
                                 If dat.Length > 0 Then
                                     Dim fSpaceMb As Long = dat(0)(1)
                                     sText = sText & ", free disk space: " & dlc.getBestSizeUnit(fSpaceMb * 1024, 2) & ")"
+                                Else
+                                    sText = sText & ")"
                                 End If
                             End If
 
@@ -305,6 +307,8 @@ Partial Public Class frmMain
                 End If
 
             End If
+
+            IsFillCompleted = True
 
         Catch ex As Exception
 
@@ -355,10 +359,10 @@ Partial Public Class frmMain
             btnChangeDatabaseNew.Enabled = True
 
             ' This saves the tree for the next non-forced fill of this hierarchy. It runs in
-            ' Finally, so it also runs on the cache path and after an error.
-            If FillTreeHierarchy = EnumFillTreeHierarchy.DatabaseHierarchy Then
+            ' Finally, also on the cache path, but only when the fill completed without an error.
+            If IsFillCompleted AndAlso FillTreeHierarchy = EnumFillTreeHierarchy.DatabaseHierarchy Then
                 Nodes_DatabaseHierarchy = TheTree.CloneNodes(Nothing)
-            ElseIf FillTreeHierarchy = EnumFillTreeHierarchy.HardDriveHierarchy Then
+            ElseIf IsFillCompleted AndAlso FillTreeHierarchy = EnumFillTreeHierarchy.HardDriveHierarchy Then
                 Nodes_HardDriveHierarchy = TheTree.CloneNodes(Nothing)
             End If
 
