@@ -56,7 +56,7 @@ Partial Public Class frmMain
                     aniInfo.AnimatedImageKeys = lstWaitIcons
                     ' Each block removes its entry once its children are built. With the list
                     ' empty, the new entry lands at index 0, which is the entry started below.
-                    If TreeView1.AnimatedNodes.Count <= 1 Then
+                    If TreeView1.AnimatedNodes.Count = 0 Then
                         TreeView1.AnimatedNodes.Add(aniInfo)
                     Else
                         TreeView1.AnimatedNodes(0) = aniInfo
@@ -110,7 +110,7 @@ Partial Public Class frmMain
                     aniInfo.OriginalImageKey = SelNode.ImageKey
                     aniInfo.OriginalSelectedImageKey = SelNode.SelectedImageKey
                     aniInfo.AnimatedImageKeys = lstWaitIcons
-                    If TreeView1.AnimatedNodes.Count <= 1 Then
+                    If TreeView1.AnimatedNodes.Count = 0 Then
                         TreeView1.AnimatedNodes.Add(aniInfo)
                     Else
                         TreeView1.AnimatedNodes(0) = aniInfo
@@ -153,7 +153,7 @@ Partial Public Class frmMain
                     aniInfo.OriginalImageKey = SelNode.ImageKey
                     aniInfo.OriginalSelectedImageKey = SelNode.SelectedImageKey
                     aniInfo.AnimatedImageKeys = lstWaitIcons
-                    If TreeView1.AnimatedNodes.Count <= 1 Then
+                    If TreeView1.AnimatedNodes.Count = 0 Then
                         TreeView1.AnimatedNodes.Add(aniInfo)
                     Else
                         TreeView1.AnimatedNodes(0) = aniInfo
@@ -194,7 +194,7 @@ Partial Public Class frmMain
                     aniInfo.OriginalImageKey = SelNode.ImageKey
                     aniInfo.OriginalSelectedImageKey = SelNode.SelectedImageKey
                     aniInfo.AnimatedImageKeys = lstWaitIcons
-                    If TreeView1.AnimatedNodes.Count <= 1 Then
+                    If TreeView1.AnimatedNodes.Count = 0 Then
                         TreeView1.AnimatedNodes.Add(aniInfo)
                     Else
                         TreeView1.AnimatedNodes(0) = aniInfo
@@ -235,7 +235,7 @@ Partial Public Class frmMain
                     aniInfo.OriginalImageKey = SelNode.ImageKey
                     aniInfo.OriginalSelectedImageKey = SelNode.SelectedImageKey
                     aniInfo.AnimatedImageKeys = lstWaitIcons
-                    If TreeView1.AnimatedNodes.Count <= 1 Then
+                    If TreeView1.AnimatedNodes.Count = 0 Then
                         TreeView1.AnimatedNodes.Add(aniInfo)
                     Else
                         TreeView1.AnimatedNodes(0) = aniInfo
@@ -256,8 +256,8 @@ Partial Public Class frmMain
                             ' column returned by GetTables.
                             Dim seaStr As String = "table_name='" & Replace(HighRankTables.Rows(i).Item("table_name"), "dbo.", "") & "'"
                             Dim foundRows() As DataRow = allTables.Select(seaStr)
-                            ' When no row matches, str is not reset. The label then shows the size
-                            ' from the previous matched row, or nothing if no earlier row matched.
+                            ' When no row matches, str is reset, so the label shows no size.
+                            str = ""
                             If foundRows.Count > 0 Then
                                 str = DLC.getBestSizeUnit(foundRows(0).Item("total_size_kb"), 2)
                             End If
@@ -285,7 +285,7 @@ Partial Public Class frmMain
                     aniInfo.OriginalImageKey = SelNode.ImageKey
                     aniInfo.OriginalSelectedImageKey = SelNode.SelectedImageKey
                     aniInfo.AnimatedImageKeys = lstWaitIcons
-                    If TreeView1.AnimatedNodes.Count <= 1 Then
+                    If TreeView1.AnimatedNodes.Count = 0 Then
                         TreeView1.AnimatedNodes.Add(aniInfo)
                     Else
                         TreeView1.AnimatedNodes(0) = aniInfo
@@ -317,7 +317,7 @@ Partial Public Class frmMain
                     aniInfo.OriginalImageKey = SelNode.ImageKey
                     aniInfo.OriginalSelectedImageKey = SelNode.SelectedImageKey
                     aniInfo.AnimatedImageKeys = lstWaitIcons
-                    If TreeView1.AnimatedNodes.Count <= 1 Then
+                    If TreeView1.AnimatedNodes.Count = 0 Then
                         TreeView1.AnimatedNodes.Add(aniInfo)
                     Else
                         TreeView1.AnimatedNodes(0) = aniInfo
