@@ -151,8 +151,12 @@ Partial Public Class frmMain
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub LazyPopulateNodeTables(Optional ByVal rootNodeCollection As TreeNodeCollection = Nothing)
-        ' Nothing starts the walk at the tree's root nodes. This runs from the background worker's
-        ' DoWork, so it runs off the UI thread.
+        ' Nothing starts the walk at the tree's root nodes. When called from the background
+        ' worker's DoWork, the walk is passed to the UI thread, which owns the tree.
+        If Me.InvokeRequired Then
+            Me.Invoke(New Action(Of TreeNodeCollection)(AddressOf LazyPopulateNodeTables), New Object() {rootNodeCollection})
+            Exit Sub
+        End If
         If rootNodeCollection Is Nothing Then rootNodeCollection = TreeView1.Nodes
         Dim tn As TreeNode
         For Each tn In rootNodeCollection
@@ -259,12 +263,12 @@ Partial Public Class frmMain
     ''' <remarks>Yeah, I'm using treeviews in .NET...</remarks>
     Private Sub TreeView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeView1.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            ' Context state is built from the node that was selected before this click. The
-            ' selection moves to the node under the cursor only afterwards.
-            updateRightClickContents(TreeView1.SelectedNode)
+            ' Context state is built from the node under the cursor, after the selection moves
+            ' to it.
             ' GetNodeAt returns Nothing over empty space, which clears the selection.
             Dim clickNode As TreeNode = TreeView1.GetNodeAt(e.X, e.Y)
             TreeView1.SelectedNode = clickNode
+            updateRightClickContents(clickNode)
             _HandleTreeClicks(_CurrentFillMode)
         ElseIf e.Button = Windows.Forms.MouseButtons.Left Then
             Dim clickNode As TreeNode = TreeView1.GetNodeAt(e.X, e.Y)
@@ -534,7 +538,7 @@ Partial Public Class frmMain
         frmChart.Caption = "[" & currentSelectedTable & "] - Data/Index Size"
         Dim ds As DataSet = sqlConn.GetTableProperties(currentSelectedTable)
         If Not ds Is Nothing Then
-            If ds.Tables.Count >= 2 Then
+            If ds.Tables.Count >= 3 Then
                 Dim dt As DataTable = ds.Tables(2)
                 ' Adds a "Data" row, filled from the first row of the first result table, to the
                 ' rows already in this table. The chart then shows the table's data size beside
