@@ -205,6 +205,7 @@ Public Class frmServerLogin
 
             myLogger.WriteToLog("TOA: Render complete after " & sw.ElapsedMilliseconds & "ms", DLLogger.LogSeverity_Enum.Debug, "LoadOnlineResources")
 
+            webClient.Dispose()
             webClient = Nothing
         Catch ex As Exception
             ReportError(ex, "", DLLogger.LogSeverity_Enum.Error, False, Nothing)
