@@ -213,7 +213,7 @@ Public Module mdlMain
                 ' The script is written to a temporary .sql file, and its path is appended so
                 ' Management Studio opens it.
                 Dim bakPath As String = myCF.StringToTempFile(stScript, "sql")
-                stLaunch &= " " & bakPath
+                stLaunch &= " """ & bakPath & """"
             End If
 
             Shell(stLaunch)
