@@ -362,7 +362,7 @@ Partial Public Class SqlLib
             ' The flag is reset here so a single cancel request is accepted and announced once.
             Me.CancelRequested = False
             RaiseEvent CancelRequestAccepted("BulkCopyProgressChanged", "Export has been cancelled after " & args.RowsCopied.ToString() & " Row/s")
-            sender = Nothing
+            args.Abort = True
         End If
 
     End Sub
@@ -375,7 +375,8 @@ Partial Public Class SqlLib
     Private Function ExecuteCommand_GetSingleResult_OleDb(ByVal SQLText As String) As [Object]
         Dim rVal As Object = Nothing
         Dim cmd As OleDb.OleDbCommand
-        Dim conn As OleDb.OleDbConnection
+        Dim conn As OleDb.OleDbConnection = Nothing
+        Dim rd As OleDb.OleDbDataReader = Nothing
 
         Try
 
@@ -385,7 +386,7 @@ Partial Public Class SqlLib
 
             cmd = New OleDb.OleDbCommand(SQLText, conn)
             cmd.CommandTimeout = Settings.QueryTimeout
-            Dim rd As OleDb.OleDbDataReader = cmd.ExecuteReader()
+            rd = cmd.ExecuteReader()
             ' Only the last row's first column survives. With no rows the result falls back to
             ' RecordsAffected. A NULL cell arrives as DBNull, which is not Nothing, so it is
             ' returned as is.
@@ -400,6 +401,8 @@ Partial Public Class SqlLib
         Catch ex As Exception
             MyLogger.WriteToLog(ex.Message.ToString(), DLLogger.LogSeverity_Enum.LogSeverity_Error, "")
         Finally
+            If rd IsNot Nothing Then rd.Close()
+            If conn IsNot Nothing Then conn.Close()
             cmd = Nothing
             conn = Nothing
         End Try
@@ -445,7 +448,7 @@ Partial Public Class SqlLib
     Private Function ExecuteCommand_OleDb(ByVal SQLText As String) As Boolean
         Dim bRes As Boolean = False
         Dim cmd As OleDb.OleDbCommand
-        Dim conn As OleDb.OleDbConnection
+        Dim conn As OleDb.OleDbConnection = Nothing
 
         Try
 
@@ -462,6 +465,7 @@ Partial Public Class SqlLib
             bRes = False
             Throw ex
         Finally
+            If conn IsNot Nothing Then conn.Close()
             cmd = Nothing
             conn = Nothing
         End Try
@@ -471,7 +475,7 @@ Partial Public Class SqlLib
     Private Function ExecuteCommand_odbc(ByVal SQLText As String) As Boolean
         Dim bRes As Boolean = False
         Dim cmd As Odbc.OdbcCommand
-        Dim conn As Odbc.OdbcConnection
+        Dim conn As Odbc.OdbcConnection = Nothing
 
         Try
 
@@ -487,6 +491,7 @@ Partial Public Class SqlLib
             MyLogger.WriteToLog(ex.Message.ToString(), DLLogger.LogSeverity_Enum.LogSeverity_Error, "")
             bRes = False
         Finally
+            If conn IsNot Nothing Then conn.Close()
             cmd = Nothing
             conn = Nothing
         End Try
@@ -574,7 +579,7 @@ Partial Public Class SqlLib
                 oRet = Nothing
             End If
         Catch ex As Exception
-            ReportError(ex, "OpenConnection to " & ConnectionString, DLLogger.LogSeverity_Enum.LogSeverity_Error)
+            ReportError(ex, "OpenConnection to " & Settings.Server_Address, DLLogger.LogSeverity_Enum.LogSeverity_Error)
             oRet = Nothing
         End Try
 
@@ -598,11 +603,13 @@ Partial Public Class SqlLib
             thOpen = Nothing
 
             ' The result is read from the cached fields, not from the thread. SQL Server gets the
-            ' SqlConnection field and every other type gets the ODBC field, so the OLE DB field is
-            ' never returned here. On timeout the fields are returned as they stand, without being
+            ' SqlConnection field, Oracle gets the OLE DB field and every other type gets the ODBC
+            ' field. On timeout the fields are returned as they stand, without being
             ' cleared.
             If (Settings.Server_Type = SQLLibConnectionSettings.Server_Type_Enum.Server_Type_SQLServer) Then
                 Return _async_cache_sqlconn
+            ElseIf (Settings.Server_Type = SQLLibConnectionSettings.Server_Type_Enum.Server_Type_Oracle) Then
+                Return _async_cache_oledbConn
             Else
                 Return _async_cache_odbcConn
             End If
