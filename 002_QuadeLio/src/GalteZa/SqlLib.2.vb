@@ -408,7 +408,7 @@ Partial Public Class SqlLib
         If convertEnumToServerEdition() <> "" Then
             s = s & RTrim(" " & convertEnumToServerEdition() & " Edition")
         End If
-        s = s & RTrim(" (" & _SQLServerRawVersion & ")")
+        If _SQLServerRawVersion <> "" Then s = s & RTrim(" (" & _SQLServerRawVersion & ")")
         Return s
     End Function
     Friend Sub ReportError(ByVal ex As Exception, Optional ByVal MoreInfo As String = "", Optional ByVal Severity As DLLogger.LogSeverity_Enum = DLLogger.LogSeverity_Enum.LogSeverity_Error)
@@ -426,7 +426,7 @@ Partial Public Class SqlLib
             MyLogger.WriteToLog(sReport & " " & MoreInfo, Severity, "")
         Else
             ' Without a logger the report goes to the console instead.
-            System.Console.WriteLine(sReport & " " & MoreInfo, Severity.ToString())
+            System.Console.WriteLine(sReport & " " & MoreInfo & " " & Severity.ToString())
         End If
         ' Only the most recent reported exception is kept, and each report overwrites it.
         _LastException = ex
@@ -463,7 +463,7 @@ Partial Public Class SqlLib
                 sSQL = Replace(sSQL, "so.name like '{search_string}'", "0=1")
             End If
             ' Dont search for system objects in source code
-            If (ObjectTypesBitwise & SqlLib.EnumObjectTypes.SearchForBinaries) > 0 Then
+            If (ObjectTypesBitwise And SqlLib.EnumObjectTypes.SearchForBinaries) > 0 Then
                 sSQL = Replace(sSQL, "1=0", "sm.definition LIKE '{search_string}'")
             End If
         End If
