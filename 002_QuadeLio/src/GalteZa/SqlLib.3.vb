@@ -145,7 +145,7 @@ Partial Public Class SqlLib
         CLR_STORED_PROCEDURE = &H800
         PLAN_GUIDE = &H1000
         PRIMARY_KEY_CONSTRAINT = &H2000
-        RULE = &H2000
+        RULE = &H1
         REPLICATION_FILTER_PROCEDURE = &H4000
         SYSTEM_TABLE = &H8000
         SYNONYM = &H10000
