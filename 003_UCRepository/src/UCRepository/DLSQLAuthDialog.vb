@@ -64,6 +64,7 @@ Public Class DLSQLAuthDialog
     ''' Shared by all probe threads started in GetServerListByPort.
     ''' </summary>
     Private Machines() As MasterBrowseList.MACHINE
+    Private ReadOnly _MachinesLock As New Object
 
     ''' <summary>
     ''' getDefaultDatabase treats these four names as replaceable defaults.
@@ -245,10 +246,10 @@ Public Class DLSQLAuthDialog
                                 Dim lvGroup As New ListViewGroup
                                 lvGroup.Name = "grp_Others_" & tmpVersion
                                 lvGroup.Header = "Other Version: " & tmpVersion
-                                If Not lvServers.Groups.Contains(lvGroup) Then
+                                If lvServers.Groups(lvGroup.Name) Is Nothing Then
                                     lvServers.Groups.Add(lvGroup)
                                 End If
-                                [thRow].Group = lvGroup
+                                [thRow].Group = lvServers.Groups(lvGroup.Name)
                                 lvGroup = Nothing
                             Else
                                 [thRow].Group = lvServers.Groups("grp_Others")
@@ -378,21 +379,27 @@ Public Class DLSQLAuthDialog
         Try
 
             Do While mCount < Machines.Length
-                If Machines(mCount).Status = 0 Then
-                    Machines(mCount).Status = -1
+                Dim bClaimed As Boolean = False
+                SyncLock _MachinesLock
+                    If Machines(mCount).Status = 0 Then
+                        Machines(mCount).Status = -1
+                        bClaimed = True
+                    End If
+                End SyncLock
+                If bClaimed Then
                     With Machines(mCount)
                         If MB.CheckServerPort(.Name, .TestedPort, tmpRslt) = True And tmpRslt <> "" Then
-                            Machines(mCount).Status = 1
                             ' The comment is the readable run at the start of the reply if that
                             ' run is longer than 5 characters. Failing that it is the run found
                             ' from character 8, and failing that the raw reply.
                             If StripReadableString(tmpRslt, 1).Length > 5 Then
                                 Machines(mCount).Comment = Trim(StripReadableString(tmpRslt, 1))
-                            ElseIf StripReadableString(tmpRslt, 8).Length > 5 Then
+                            ElseIf tmpRslt.Length >= 7 AndAlso StripReadableString(tmpRslt, 8).Length > 5 Then
                                 Machines(mCount).Comment = Trim(StripReadableString(tmpRslt, 8))
                             Else
                                 Machines(mCount).Comment = tmpRslt
                             End If
+                            Machines(mCount).Status = 1
                         Else
                             Machines(mCount).Status = 2
                         End If
@@ -533,7 +540,9 @@ Public Class DLSQLAuthDialog
             RaiseEvent DomainServerListAvailable(DT_Servers)
         Catch ex As Exception
             ReportError(ex, "GetServersInNetwork")
-            Me.Cursor = Cursors.Default
+            If Not Me.InvokeRequired Then
+                Me.Cursor = Cursors.Default
+            End If
         End Try
     End Sub
 
@@ -1042,9 +1051,11 @@ Public Class DLSQLAuthDialog
 
     Private Sub DLSQLAuthDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' Settings assigned through ConnectionSettings before Load are replaced by this fresh
-        ' object.
-        prp_ConnectionSettings = New SQLLibConnectionSettings
+        ' Settings assigned through ConnectionSettings before Load are kept; a fresh object is
+        ' created only when none was assigned.
+        If prp_ConnectionSettings Is Nothing Then
+            prp_ConnectionSettings = New SQLLibConnectionSettings
+        End If
 
         If MyLogger Is Nothing Then
             MyLogger = New GalteZa.DLLogger
