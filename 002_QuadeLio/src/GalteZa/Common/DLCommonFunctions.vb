@@ -1434,10 +1434,10 @@ Public Class DLCommonFunctions
         'END WITH DATA LENGTH LIMIT
 
         If rowFieldDelimiter.Row Is Nothing Or rowFieldDelimiter.Row = "" Then
-            rowFieldDelimiter.Row = vbTab
+            rowFieldDelimiter.Row = vbCrLf
         End If
         If rowFieldDelimiter.Field Is Nothing Or rowFieldDelimiter.Field = "" Then
-            rowFieldDelimiter.Field = vbCrLf
+            rowFieldDelimiter.Field = vbTab
         End If
 
         rowFieldDelimiter.TextQualifier = TextQualifier
@@ -1876,6 +1876,7 @@ Public Class DLCommonFunctions
 
                     'Checking if the rowCancel was activated and if so go out of both loops (the loop within the row loop and the row loop as well)
                     If bstringToDataTableCancel Then
+                        bstringToDataTableCancel = False
                         WriteDebug("Cancel Request completed", DLLogger.LogSeverity_Enum.LogSeverity_Information, , True)
                         Exit Do
                     End If
@@ -2258,6 +2259,7 @@ Public Class DLCommonFunctions
 
             Dim subKeyNames() As String
             subKeyNames = ctrlKey.GetSubKeyNames()
+            ctrlKey.Close()
             For i = 0 To UBound(subKeyNames)
                 res2.Add(subKeyNames(i).ToString)
             Next i
