@@ -237,12 +237,14 @@ Namespace GalteZa.UserControls
                     ' Get the offset for the length of the search string, and then
                     ' make a brush for drwaing the search string (can make variable)
                     pt.Offset(charOffset, 0)
+                    sb.Dispose()
                     sb = New SolidBrush(Me.HighlightWrappedTextColor)
                     e.Graphics.DrawString(highlightedTxt, Me.Font, sb, pt)
                 Else
                     ' Nodes without a wrapped part are left to the default drawing.
                     e.DrawDefault = True
                 End If
+                sb.Dispose()
             End If
 
         End Sub
@@ -276,9 +278,9 @@ Namespace GalteZa.UserControls
 
         Private Sub unHighlightNode(theNode As TreeNode)
             Try
-                ' Nodes with no Tag are never un-highlighted, even when their back colour matches
-                ' HighlightColor.
-                If Not theNode.Tag Is Nothing Then
+                ' Nodes with no Tag are only un-highlighted when HighlightUseTag is off and their back
+                ' colour matches HighlightColor.
+                If Not theNode.Tag Is Nothing Or Not HighlightUseTag Then
                     If HighlightUseTag Then
                         If theNode.Tag.ToString.Contains("/hl/") Then
                             theNode.BackColor = Me.BackColor
@@ -313,6 +315,7 @@ Namespace GalteZa.UserControls
                         ' The next repaint of the node removes it.
                         g = Me.CreateGraphics
                         g.DrawRectangle(thebrush, thebounds)
+                        g.Dispose()
                     Finally
                         thebrush.Dispose()
                     End Try
@@ -326,9 +329,9 @@ Namespace GalteZa.UserControls
             If expandNode Then
                 theNode.EnsureVisible()
             End If
-            ' This runs for every match when selectNode is set, so the last match found ends up
+            ' Only the first match of a search, the one that leaves TNC holding a single node, is
             ' selected.
-            If selectNode Then
+            If selectNode And TNC.Count = 1 Then
                 theNode.TreeView.SelectedNode = theNode
             End If
 
@@ -370,7 +373,7 @@ Namespace GalteZa.UserControls
                 Me.HighlightColor = Color.Yellow
             End If
             ' No internalRoot marks the top-level call. Only this call clears TNC and, if asked,
-            ' HighlightedNodes. It reads Nodes(0), so the tree needs at least one root node, and
+            ' HighlightedNodes. It reads Nodes(0) when the tree has a root node, and
             ' that node is used only in the error report.
             If internalRoot Is Nothing Then
                 If clearPreviouslyHighlightedItems Then
@@ -380,7 +383,7 @@ Namespace GalteZa.UserControls
                     HighlightedNodes.Clear()
                 End If
                 TNC.Clear()
-                internalRoot = tn.Nodes(0)
+                If tn.Nodes.Count > 0 Then internalRoot = tn.Nodes(0)
                 nodesToSearch = tn.Nodes
             Else
                 nodesToSearch = internalRoot.Nodes
@@ -545,6 +548,7 @@ Namespace GalteZa.UserControls
         End Sub
 
         Private Sub _swTimer_Tick(sender As Object, e As System.EventArgs) Handles _swTimer.Tick
+            TimerTickEnd()
             _DraggedNodeOriginalBackColor = Me.SelectedNode.BackColor
             _DraggedNode = Me.SelectedNode
             ' A clone is handed to the drag, and the tree node itself is kept in _DraggedNode so
