@@ -17,7 +17,7 @@ Partial Public Class UCRepository
 
     Public Property AllowSelectGroup As Boolean
         Get
-            Return cMenu_Group.Visible
+            Return cMenu_Group.Available
         End Get
         Set(ByVal value As Boolean)
             ' Hiding the group menu item is what prevents selecting a group.
@@ -247,6 +247,7 @@ Partial Public Class UCRepository
     Private Function LoadDataTables(Optional ByVal forceReload As Boolean = False) As Boolean
         Try
 
+            LoadDataTables = DTIsReady
             If DTIsReady = False Or forceReload = True Then
                 LoadDataTables = Me._RepositoryItems.Load()
 
