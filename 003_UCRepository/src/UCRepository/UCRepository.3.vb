@@ -47,6 +47,8 @@ Partial Public Class UCRepository
         'Multiselect of treenodes
         If TreeView1.HighlightedNodes Is Nothing Then Exit Sub
         With TreeView1.HighlightedNodes
+            If .Count = 0 Then Exit Sub
+            If _NodeNavigator > .Count - 1 Then _NodeNavigator = .Count - 1
             If bMoveForward Then
                 ' The index is clamped to the highlighted range and does not wrap at either end.
                 If _NodeNavigator < (.Count - 1) Then
@@ -403,6 +405,7 @@ Partial Public Class UCRepository
         ' ImageList1 without sharing the source bitmap.
         Dim resultImage As Bitmap = CType(theImage.Clone(), Bitmap)
         If GroupNumberDisplay = GroupNumberDisplayEnum.DisplayIconNumber Then
+            resultImage.Dispose()
             resultImage = FX.embedNumberInIcon(thenumber, theImage, BackColor, ForeColor, Nothing)
         End If
         Return resultImage
@@ -429,6 +432,10 @@ Partial Public Class UCRepository
             ' Clearing DTIsReady makes the wait state below apply to a forced reload.
             ' RunWorkerAsync must not be called while the previous load is still running.
             If forceReload Then DTIsReady = False
+            Do While Thread_DTLoader.IsBusy
+                Application.DoEvents()
+                System.Threading.Thread.Sleep(20)
+            Loop
             Thread_DTLoader.RunWorkerAsync()
         Else
             LoadDataTables(forceReload)
@@ -456,7 +463,10 @@ Partial Public Class UCRepository
             MyLogger.WriteToLog("Waiting for DataTables thread to load", GalteZa.DLLogger.LogSeverity_Enum.LogSeverity_Verbose, "")
             Me.Cursor = Cursors.WaitCursor
             Me.Refresh()
-            DoEvents()
+            Do While Thread_DTLoader.IsBusy
+                Application.DoEvents()
+                System.Threading.Thread.Sleep(20)
+            Loop
         End If
 
         Try
@@ -465,6 +475,7 @@ Partial Public Class UCRepository
                 ' the loops keeps the window responsive during long lists.
                 .SuspendLayout()
                 .Nodes.Clear()
+                txtSuperSearch.AutoCompleteCustomSource.Clear()
                 .Visible = False
                 pSearchPanel.Visible = False
                 groupName = "<All>"
@@ -574,7 +585,7 @@ Partial Public Class UCRepository
                         groupIndex += 1
                     End While
 
-                    If UseDynamicFonts Then
+                    If UseDynamicFonts And maxFontSize > 0 Then
                         ' Rows are sized for the largest group font. For example, 16 pt gives
                         ' CInt(25.6) = 26 px. Without dynamic fonts, a 12 pt tree gets 24 px rows.
                         .ItemHeight = CInt(maxFontSize * 1.6)
