@@ -86,7 +86,7 @@ Public Class UCRepositoryConfig
             database = Replace(database, "]", "")
         Catch ex As Exception
             ReportError(ex, "", DLLogger.LogSeverity_Enum.LogSeverity_Error, False, Nothing)
-            database = "DLRepository"
+            database = Nothing
         End Try
         Return database
     End Function
