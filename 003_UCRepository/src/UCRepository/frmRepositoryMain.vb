@@ -100,8 +100,8 @@ Public Class frmRepositoryMain
     Public Event RepositoryItemSelected(ByVal ItemType As GalteZa.DLRepositoryCollection.RepositoryType_Enum, ByVal ServerDetails As GalteZa.Interfaces.DLGlobalInterfaces.IRepositoryServer, ByVal GroupDetails As GalteZa.Interfaces.DLGlobalInterfaces.IRepositoryGroup)
 
     Private Sub UcRepository1_RepositoryItemSelected(ByVal ItemType As GalteZa.DLRepositoryCollection.RepositoryType_Enum, ByVal ServerDetails As GalteZa.Interfaces.DLGlobalInterfaces.IRepositoryServer, ByVal GroupDetails As GalteZa.Interfaces.DLGlobalInterfaces.IRepositoryGroup) Handles UcRepository1.RepositoryItemSelected
-        ' GroupDetails is not passed on; subscribers always receive Nothing for it.
-        RaiseEvent RepositoryItemSelected(ItemType, ServerDetails, Nothing)
+        ' GroupDetails is passed on to subscribers as received from the control.
+        RaiseEvent RepositoryItemSelected(ItemType, ServerDetails, GroupDetails)
         RaiseEvent RepositoryItemsSelected(ItemType, New List(Of GalteZa.Interfaces.DLGlobalInterfaces.IRepositoryServer) From {ServerDetails})
     End Sub
 
