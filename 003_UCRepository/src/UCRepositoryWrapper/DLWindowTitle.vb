@@ -192,7 +192,7 @@ Partial Public Class DLWindowTitle
             ' Expected range is 0 to 255.
             _ControlsAlphaLevel = value
             btnClose.Alpha = value
-            btnMaxRestore.Alpha = value
+            If _MaxButtonEnabled Then btnMaxRestore.Alpha = value
             btnMinimize.Alpha = value
             btnShade.Alpha = value
             btnWindowMenu.Alpha = value
@@ -1224,6 +1224,7 @@ Partial Public Class DLWindowTitle
         ' font whose line is 13 px high, in a 25 px caption, gives 8.25 * 25 / 13, about 15.9 pt.
         CalcFontSizeByLabelHeight = LabelHeight / TheFont.GetHeight() * TheFont.Size
     End Function
+    Private _DynamicFont As Font = Nothing
     ''' <summary>
     ''' Resize Icon and title in order to fill perfectly the top bar
     ''' </summary>
@@ -1234,7 +1235,9 @@ Partial Public Class DLWindowTitle
             Dim [oF] As Font = GradientAnimation1.Font
             ' The 0.9 factor leaves a margin so the text is slightly smaller than the full caption
             ' height.
-            Me.GradientAnimation1.Font = New Font([oF].Name, CalcFontSizeByLabelHeight(Me.GradientAnimation1.Height, Me.GradientAnimation1.Font) * 0.9)
+            Me.GradientAnimation1.Font = New Font([oF].Name, CSng(CalcFontSizeByLabelHeight(Me.GradientAnimation1.Height, Me.GradientAnimation1.Font) * 0.9), [oF].Style)
+            If [oF] Is _DynamicFont Then [oF].Dispose()
+            _DynamicFont = Me.GradientAnimation1.Font
         End If
     End Sub
     Private Sub lblTitle_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -1362,10 +1365,10 @@ Partial Public Class DLWindowTitle
         Dim MinWidth As Integer
         Dim MinHeight As Integer
 
+        ' At 0 and 100 copies of the source bitmaps are returned.
+        If Balance = 0 Then Return img1.Clone
+        If Balance = 100 Then Return img2.Clone
         img = img1.Clone
-        ' At 0 and 100 the source bitmaps themselves are returned, not the clone.
-        If Balance = 0 Then Return img1
-        If Balance = 100 Then Return img2
 
         ' Only the overlapping area is blended; pixels outside it keep img1's colours.
         If img2.Width > img1.Width Then MinWidth = img1.Width Else MinWidth = img2.Width
@@ -1421,27 +1424,42 @@ Partial Public Class DLWindowTitle
 
 #Region "Mouse Enter/Leave Event Manage Icon Change"
 
+    Private _BlendFrame As Image = Nothing
+    Private Sub _ShowBlendFrame(ByVal frame As Image)
+        Dim old As Image = _BlendFrame
+        GradientAnimation1.Image = frame
+        _BlendFrame = frame
+        If old IsNot Nothing AndAlso old IsNot frame Then old.Dispose()
+    End Sub
     Private Sub BlendIconToHighlight()
         If Not _IconMouseOver Is Nothing And Not GradientAnimation1.Image Is Nothing Then
             Dim i As Integer = 0
-            ' 101 frames from 0 to 100 percent. Each frame builds two new bitmaps from the icons
-            ' and a blended one.
+            ' 101 frames from 0 to 100 percent. The icons are converted to bitmaps once and each
+            ' frame builds a blended one.
+            Dim b1 As Bitmap = _Icon.ToBitmap
+            Dim b2 As Bitmap = _IconMouseOver.ToBitmap
             For i = 0 To 100
-                GradientAnimation1.Image = BlendImage(_Icon.ToBitmap, _IconMouseOver.ToBitmap, i)
+                _ShowBlendFrame(BlendImage(b1, b2, i))
                 ' Repaints only every second frame.
                 If i Mod 2 = 0 Then GradientAnimation1.Refresh()
             Next
+            b1.Dispose()
+            b2.Dispose()
         End If
     End Sub
     Private Sub BlendIconToHighlight_Back()
         If Not _IconMouseOver Is Nothing And Not GradientAnimation1.Image Is Nothing Then
             Dim i As Integer = 0
+            Dim b1 As Bitmap = _Icon.ToBitmap
+            Dim b2 As Bitmap = _IconMouseOver.ToBitmap
             For i = 100 To 0 Step -1
-                GradientAnimation1.Image = BlendImage(_Icon.ToBitmap, _IconMouseOver.ToBitmap, i)
+                _ShowBlendFrame(BlendImage(b1, b2, i))
                 ' Unlike the forward blend, this one pumps messages every second frame instead of
                 ' refreshing.
                 If i Mod 2 = 0 Then Application.DoEvents()
             Next
+            b1.Dispose()
+            b2.Dispose()
         End If
     End Sub
 #End Region
@@ -1475,7 +1493,7 @@ Partial Public Class DLWindowTitle
 
 #Region "GradientAnimation MouseImage Enter and Leave = Change ico/bmp"
     Private Sub GradientAnimation1_MouseImageEnter() Handles GradientAnimation1.MouseImageEnter
-        If _IconMouseOver IsNot Nothing Then BlendIconToHighlight()
+        If _IconMouseOver IsNot Nothing And _Icon IsNot Nothing Then BlendIconToHighlight()
     End Sub
     Private Sub GradientAnimation1_MouseImageLeave() Handles GradientAnimation1.MouseImageLeave
         If Not _Icon Is Nothing And Not _IconMouseOver Is Nothing Then
