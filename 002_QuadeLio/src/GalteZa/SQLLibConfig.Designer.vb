@@ -73,7 +73,7 @@ Friend NotInheritable Class SQLLibConfig
     
     <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
      Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-     Global.System.Configuration.DefaultSettingValueAttribute("Provider=Microsoft.Jet.OLEDB.4.0;;" & vbCrLf & "Data Source={DatabaseName};" & vbCrLf & "Password={Password};" & vbCrLf & "Jet OLEDB:Database Password={Password}Mode=Share Deny None")>  _
+     Global.System.Configuration.DefaultSettingValueAttribute("Provider=Microsoft.Jet.OLEDB.4.0;;" & vbCrLf & "Data Source={DatabaseName};" & vbCrLf & "Password={Password};" & vbCrLf & "Jet OLEDB:Database Password={Password};" & vbCrLf & "Mode=Share Deny None")>  _
     Public ReadOnly Property AccessConnString_OleDb() As String
         Get
             Return CType(Me("AccessConnString_OleDb"),String)
@@ -1069,7 +1069,7 @@ Friend NotInheritable Class SQLLibConfig
         "            step.step_name," & vbCrLf &
         "            t.job_start_time," & vbCrLf &
         "            DATEDIFF(minute,t.job_start_time,GETDATE()) AS [Running_Minutes]," & vbCrLf &
-        "            CAST(DATEDIFF(day,GETDATE(),t.job_start_time) AS VARCHAR(5)) + 'd:' + CONVERT(varchar(50),DATEADD(second,DATEDIFF(second,t.job_start_time,GETDATE()),'20100101 0:00:00'),108) AS Running_DayHHMMSS," & vbCrLf &
+        "            CAST(DATEDIFF(day,t.job_start_time,GETDATE()) AS VARCHAR(5)) + 'd:' + CONVERT(varchar(50),DATEADD(second,DATEDIFF(second,t.job_start_time,GETDATE()),'20100101 0:00:00'),108) AS Running_DayHHMMSS," & vbCrLf &
         "                  (60*(step.last_run_duration/10000)) + (step.last_run_duration%10000/100) as last_run_duration," & vbCrLf &
         "                  [database_name]" & vbCrLf &
         "      from msdb..sysjobs sj" & vbCrLf &
@@ -1568,7 +1568,7 @@ Friend NotInheritable Class SQLLibConfig
         vbTab & vbTab & vbTab & vbTab & "ELSE ''" & vbCrLf &
         vbTab & vbTab & vbTab & "END +" & vbCrLf &
         vbTab & vbTab & vbTab & "CASE " & vbCrLf &
-        vbTab & vbTab & vbTab & vbTab & "WHEN (sc.IS_NULLABLE = 'NO' OR @AllowAllNulls=1) THEN ' NOT NULL ' ELSE ' NULL '" & vbCrLf &
+        vbTab & vbTab & vbTab & vbTab & "WHEN (sc.IS_NULLABLE = 'NO' AND @AllowAllNulls=0) THEN ' NOT NULL ' ELSE ' NULL '" & vbCrLf &
         vbTab & vbTab & vbTab & "END + " & vbTab & vbTab & vbCrLf &
         vbTab & vbTab & vbTab & "CASE " & vbCrLf &
         vbTab & vbTab & vbTab & vbTab & "WHEN sc.COLUMN_DEFAULT IS NOT NULL THEN ' DEFAULT ' + CAST(sc.COLUMN_DEFAULT AS VARCHAR(100))" & vbCrLf &
