@@ -561,10 +561,10 @@ Public Class UCRepository
             If e.KeyCode = Keys.Delete Then
                 _confirmDeleteServer()
             End If
-            If e.KeyValue = ">" Then
+            If e.KeyCode = Keys.OemPeriod And e.Shift = True Then
                 _SearchResultsTagNext()
             End If
-            If e.KeyCode = "<" Then
+            If e.KeyCode = Keys.Oemcomma And e.Shift = True Then
                 _SearchResultsTagNext(False)
             End If
         Catch ex As Exception
@@ -628,6 +628,8 @@ Public Class UCRepository
 
         If TreeView1.HighlightedNodes Is Nothing Then Exit Sub
         myList = TreeView1.HighlightedNodes()
+        If myList.Count = 0 Then Exit Sub
+        If _NodeNavigator > myList.Count - 1 Then _NodeNavigator = myList.Count - 1
 
         If bMoveForward = True Then
             If _NodeNavigator < myList.Count - 1 Then _NodeNavigator += 1
@@ -780,13 +782,13 @@ Public Class UCRepository
         If Not TreeView1.SelectedNode Is Nothing Then
             ' RIGHT CLICK -> GROUP
             objImageKey = TreeView1.SelectedNode.ImageKey
-            ' Only these exact keys match, ignoring case under Option Compare Text. A server
-            ' marked Server_Online, or a group with a numbered key such as "Group3", leaves both
-            ' items as they were last set.
+            ' Only these keys and numbered group keys such as "Group3" match, ignoring case under
+            ' Option Compare Text. A server marked Server_Online leaves both items as they were
+            ' last set.
             If objImageKey = "Server" OrElse objImageKey = "Server_Opened" Then
                 cMenu_Server.Visible = True
                 cMenu_Group.Visible = False
-            ElseIf objImageKey = "Group" Then
+            ElseIf objImageKey = "Group" OrElse objImageKey Like "Group#*" Then
                 cMenu_Server.Visible = False
                 cMenu_Group.Visible = True
             End If
@@ -998,6 +1000,10 @@ Public Class UCRepository
 
         ' Clear existing and Load DataTable
         If AsyncLoad = True Then
+            Do While Thread_DTLoader.IsBusy
+                Me.DoEvents()
+                System.Threading.Thread.Sleep(10)
+            Loop
             ' Clearing DTIsReady makes the worker's LoadDataTables reload instead of keeping the
             ' tables it already has.
             If forceReload Then
@@ -1022,11 +1028,15 @@ Public Class UCRepository
         Application.DoEvents()
 
         ' Wait for Thread_DTLoader to finish:
-        If DTIsReady = False Then
+        If DTIsReady = False OrElse Thread_DTLoader.IsBusy Then
             MyLogger.WriteToLog("Waiting for DataTables thread to load", DLLogger.LogSeverity_Enum.LogSeverity_Verbose, "")
             Me.Cursor = Cursors.WaitCursor
             Me.Refresh()
             Me.DoEvents()
+            Do While Thread_DTLoader.IsBusy
+                Me.DoEvents()
+                System.Threading.Thread.Sleep(10)
+            Loop
         End If
         ' ---------------------------------------------------------
 
@@ -1053,6 +1063,7 @@ Public Class UCRepository
                     If UseDynamicFonts Then treeServer.NodeFont = New Font(TreeView1.Font.FontFamily, 14, FontStyle.Bold)
                     ItemIcon = ImageList1.Images("Group_Yellow")
                     ItemIcon = embedNumberInIcon(DT.Rows.Count, CType(ItemIcon, Bitmap))
+                    If ImageList1.Images.ContainsKey("Group_All") Then ImageList1.Images.RemoveByKey("Group_All")
                     ImageList1.Images.Add("Group_All", ItemIcon)
                     treeServer.ImageKey = "Group_All"
                     treeServer.SelectedImageKey = "Group_All"
@@ -1149,7 +1160,7 @@ Public Class UCRepository
                             Application.DoEvents()
                         End While
                     Next
-                    If UseDynamicFonts Then
+                    If UseDynamicFonts AndAlso maxFontSize > 0 Then
                         ' Row height fits the largest group font: 16pt gives 25.6, which is stored
                         ' as 26. Without dynamic fonts, a 12pt tree gets 24.
                         .ItemHeight = maxFontSize * 1.6
@@ -1204,10 +1215,11 @@ Public Class UCRepository
             If BackgroundWorker1_OnlineStatus.IsBusy = False And BackgroundWorker2_VersionStatus.IsBusy = False Then
                 ' Not busy by previous thread, run the two threads now
                 applyInstantGroupsToTree()
-                ' The workers start only while either result table is still Nothing. Once both are
-                ' filled, later fills reuse those first results and no new status or version query
-                ' runs.
-                If DT_ServersByStatus Is Nothing Or DT_ServersByVersion Is Nothing Then
+                ' The workers start on every fill, so the grouping is rebuilt from fresh results
+                ' once both have finished.
+                Background1Complete = False
+                Background2Complete = False
+                If EnableInstantGroups Then
                     With LoadingCircle2
                         .InnerCircleRadius = 5
                         .OuterCircleRadius = 7
@@ -1278,7 +1290,8 @@ Public Class UCRepository
 
             Dim ternT As TreeNode
             Dim searchResults As List(Of TreeNode)
-            Dim trnGrouping As TreeNode = TreeView1.Nodes.Add("Instant Grouping")
+            TreeView1.Nodes.RemoveByKey("Instant Grouping")
+            Dim trnGrouping As TreeNode = TreeView1.Nodes.Add("Instant Grouping", "Instant Grouping")
             Dim tnSt As TreeNode = trnGrouping.Nodes.Add("By Status")
             Dim tnSv As TreeNode = trnGrouping.Nodes.Add("By Version/Edition")
             Dim newClone As TreeNode = Nothing
