@@ -226,6 +226,7 @@ Public Class RepositoryScreensTests
         Assert.Equal(size + 1, Tree.Font.Size)
         _main.UcRepository1.ZoomOut()
         Assert.NotEmpty(Tree.Nodes.Find("Betamax", True))
+        Assert.Single(_main.UcRepository1.txtSuperSearch.AutoCompleteCustomSource.Cast(Of String), Function(s) s = "Betamax")
     End Sub
 
     <Fact>
@@ -237,12 +238,17 @@ Public Class RepositoryScreensTests
         Press(_main.UcRepository1.txtSuperSearch, Keys.Enter)
         Assert.Equal("3", _main.UcRepository1.lblNumSearchResults.Text)
         Dim hits = Tree.HighlightedNodes
+        Assert.Same(hits(0), Tree.SelectedNode)
         Press(Tree, Keys.Shift Or Keys.OemPeriod)
         Assert.Same(hits(1), Tree.SelectedNode)
         Press(Tree, Keys.Shift Or Keys.OemPeriod)
         Assert.Same(hits(2), Tree.SelectedNode)
         Press(Tree, Keys.Shift Or Keys.Oemcomma)
         Assert.Same(hits(1), Tree.SelectedNode)
+        _main.UcRepository1.txtSuperSearch.Text = "delta"
+        Press(_main.UcRepository1.txtSuperSearch, Keys.Enter)
+        Assert.Equal("0", _main.UcRepository1.lblNumSearchResults.Text)
+        Click(_main.UcRepository1.btnSearchNavigateNext)
     End Sub
 
     <Fact>
