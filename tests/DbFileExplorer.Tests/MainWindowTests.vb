@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports DbFileExplorer
 
-' The main window (issue 9) against the SQL Server stand-in, joined as Connect joins it: sqlConn
+' The main window against the SQL Server stand-in, joined as Connect joins it: sqlConn
 ' takes a SqlLib logged on to the server, then frmMain shows and fills its tree.
 Public Class MainWindowTests
     Implements IClassFixture(Of StandInServer)

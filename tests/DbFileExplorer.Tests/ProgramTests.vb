@@ -4,7 +4,7 @@ Imports DbFileExplorer
 ' The tests drive Windows Forms windows, which must not run on several threads at once.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-' The program's start (issue 8), through its own forms and modules as the start joins them.
+' The program's start, through its own forms and modules as the start joins them.
 Public Class ProgramTests
 
     Private Shared Sub WaitFor(condition As Func(Of Boolean), timeoutMs As Integer)

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports DbFileExplorer
 
-' The main window's other windows (issue 10), opened from its tree menu against the stand-in.
+' The main window's other windows, opened from its tree menu against the stand-in.
 Public Class WindowsTests
     Implements IClassFixture(Of StandInServer), IDisposable
 
