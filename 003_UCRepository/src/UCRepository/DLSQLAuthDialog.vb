@@ -342,7 +342,7 @@ Public Class DLSQLAuthDialog
     ''' </summary>
     Friend Function StripReadableString(ByVal stIn As String, Optional ByVal StartPoint As Integer = 1) As String
         StripReadableString = stIn
-        If StartPoint > 1 Then StripReadableString = StripReadableString.Remove(0, StartPoint - 1)
+        If StartPoint > 1 Then StripReadableString = StripReadableString.Remove(0, Math.Min(StartPoint - 1, StripReadableString.Length))
 
         Try
 
@@ -394,7 +394,7 @@ Public Class DLSQLAuthDialog
                             ' from character 8, and failing that the raw reply.
                             If StripReadableString(tmpRslt, 1).Length > 5 Then
                                 Machines(mCount).Comment = Trim(StripReadableString(tmpRslt, 1))
-                            ElseIf tmpRslt.Length >= 7 AndAlso StripReadableString(tmpRslt, 8).Length > 5 Then
+                            ElseIf StripReadableString(tmpRslt, 8).Length > 5 Then
                                 Machines(mCount).Comment = Trim(StripReadableString(tmpRslt, 8))
                             Else
                                 Machines(mCount).Comment = tmpRslt
