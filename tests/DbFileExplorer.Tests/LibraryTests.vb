@@ -41,5 +41,16 @@ Public Class LibraryTests
         File.Delete(logger.logFilename)
         Assert.EndsWith(" [2] Log Initialized", lines(0))
         Assert.EndsWith(" [4] Re-running as Administrator", lines(1))
+
+        ' A log over its size limit that cannot be moved aside (the rotated name drops the ".log"
+        ' of its folder's name) is still written to, once its error is reported.
+        Dim folder = Path.Combine(Path.GetTempPath(), "LibraryTests_" & Guid.NewGuid().ToString("N") & ".logs")
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(Path.Combine(folder, "app.log"), New String("x"c, 4096) & vbLf)
+        Dim full As New DLLogger With {.LogType = DLLogger.LoggerType_Enum.DL_FILELOGGER, .logFilename = folder & "\app.log", .logfileMaxSizeK = 1}
+        full.WriteToLog("Log Initialized", DLLogger.LogSeverity_Enum.Info4, "")
+        lines = File.ReadAllLines(Path.Combine(folder, "app.log"))
+        Directory.Delete(folder, True)
+        Assert.EndsWith(" [2] Log Initialized", lines.Last)
     End Sub
 End Class

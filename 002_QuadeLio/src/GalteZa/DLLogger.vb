@@ -243,8 +243,8 @@ Public Class DLLogger
                 w.WriteLine(Now.ToString + " [Log Recycled]")
                 w.Flush()
             End Using
-            ' From the first write, this re-enters WriteToLog while bFirstFileInit is still True.
-            ' The new file is below the limit, so no second rotation happens.
+            ' From the first write, this re-enters WriteToLog after bFirstFileInit is cleared, so
+            ' neither this line nor an error report from a failed move rotates again.
             WriteDebug("Log Recycled")
         Catch ex As Exception
             ReportError(ex)
@@ -276,8 +276,8 @@ Public Class DLLogger
                 Try
                     ' The size check and any rotation happen only once per instance.
                     If bFirstFileInit Then
-                        If logFileSizeK() > logfileMaxSizeK Then RecycleLog()
                         bFirstFileInit = False
+                        If logFileSizeK() > logfileMaxSizeK Then RecycleLog()
                     End If
                     Using w As StreamWriter = File.AppendText(sFilename)
                         ' Severity is written as its number, for example "[4]" for Error.
