@@ -91,6 +91,18 @@ Public Class SqlLibQueryTests
     End Sub
 
     <Fact>
+    Public Sub ObjectsChecksumOfADatabaseWhoseNameHoldsAQuote()
+        Dim sql As SqlLib = _server.NewSqlLib()
+        Assert.True(sql.ExecuteCommand("CREATE DATABASE [O'Brien Db]"))
+        Try
+            Dim sum As Object = sql.ExecuteCommand_GetSingleResult("SELECT AVG(CAST(CHECKSUM(name) AS BIGINT)) FROM [O'Brien Db].sys.objects")
+            Assert.Equal(CLng(sum), sql.Cache.DatabaseObjectsChecksum("O'Brien Db"))
+        Finally
+            sql.ExecuteCommand("DROP DATABASE [O'Brien Db]")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RefusedStatementIsAnErrorNotAnEmptyTable()
         Dim sql As SqlLib = _server.NewSqlLib("SalesDb")
         Dim warned As Boolean = False

@@ -467,8 +467,10 @@ Partial Public Class SqlLib
                 sSQL = Replace(sSQL, "1=0", "sm.definition LIKE '{search_string}'")
             End If
         End If
-        ' Replace template with actual DB name
-        sSQL = Replace(sSQL, "{db_name}", sDatabase)
+        ' Replace template with actual DB name: quotes doubled inside its string literals, and in
+        ' brackets with "]" doubled where it names the database
+        sSQL = Replace(sSQL, "'{db_name}'", "'" & Replace(sDatabase, "'", "''") & "'")
+        sSQL = Replace(sSQL, "{db_name}", "[" & Replace(sDatabase, "]", "]]") & "]")
         ' Replace template with actual search string
         ' Match to the beginning of the string
         If MatchType = SqlLib.EnumSearchWildCardSwitch.BeginsWith Then
