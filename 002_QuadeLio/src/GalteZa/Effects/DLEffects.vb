@@ -248,12 +248,15 @@ Public Class DLEffects
             ReDim ImgBytes(dataSize - 1)
             System.Runtime.InteropServices.Marshal.Copy(ptr, ImgBytes, 0, dataSize)
             Dim ColorB As Byte()
-            For x = 0 To (ImgBytes.Length - 4) Step 3
-                ColorB = ColorSetBrightnessARGB(ImgBytes(x), ImgBytes(x + 1), ImgBytes(x + 2), ImgBytes(x + 3), CType(BrightnessBalancePercent, Short), MinimumColor)
-                ImgBytes(x) = ColorB(0)
-                ImgBytes(x + 1) = ColorB(1)
-                ImgBytes(x + 2) = ColorB(2)
-                ImgBytes(x + 3) = ColorB(3)
+            ' A pixel's bytes run B, G, R and then, in 32-bit formats, alpha, which is passed as
+            ' the untouched A. In 24-bit formats that fourth byte belongs to the next pixel and is
+            ' handed back unchanged.
+            For x = 0 To (ImgBytes.Length - 4) Step Image.GetPixelFormatSize(img.PixelFormat) \ 8
+                ColorB = ColorSetBrightnessARGB(ImgBytes(x + 3), ImgBytes(x + 2), ImgBytes(x + 1), ImgBytes(x), CType(BrightnessBalancePercent, Short), MinimumColor)
+                ImgBytes(x) = ColorB(3)
+                ImgBytes(x + 1) = ColorB(2)
+                ImgBytes(x + 2) = ColorB(1)
+                ImgBytes(x + 3) = ColorB(0)
             Next
             ' The output is locked with the source's format so the copied bytes keep the same
             ' layout row for row.
@@ -372,6 +375,10 @@ Public Class DLEffects
         Try
             ' Lock the bitmap's bits.  
             Dim rect As New Rectangle(0, 0, width, height)
+            ' Both inputs are copied to the overlap in img1's pixel format, so both buffers and the
+            ' output share one layout, and the caller's bitmaps are never left locked.
+            img1 = img1.Clone(rect, img1.PixelFormat)
+            img2 = img2.Clone(rect, img1.PixelFormat)
             Dim bmpData1 As System.Drawing.Imaging.BitmapData = _
                 img1.LockBits(rect, System.Drawing.Imaging.ImageLockMode.ReadOnly, img1.PixelFormat)
             Dim ptr1 As IntPtr = bmpData1.Scan0
@@ -497,14 +504,13 @@ Public Class DLEffects
                 ' Output pixels are always opaque, whatever the source alpha.
                 Cblended = Color.FromArgb(255, Red, Green, Blue)
                 If keepTransparentColor = True And C1 = transparentColor Then
-                    Stop
+                    ' The pixel keeps its colour, which MakeTransparent below clears.
                 Else
                     timg.SetPixel(ImgX, ImgY, Cblended)
                 End If
             Next
         Next
-        ' With no argument, MakeTransparent clears the colour of the bottom-left pixel.
-        If keepTransparentColor = True Then timg.MakeTransparent()
+        If keepTransparentColor = True Then timg.MakeTransparent(transparentColor)
         Return timg
 
     End Function
@@ -531,7 +537,7 @@ Public Class DLEffects
     End Function
 
     Private Function AddOrSubstractToGivenRange(Number As Integer, AddSubs As Integer, MinRange As Integer, MaxRange As Integer) As Integer
-        If Number + AddSubs <= MaxRange Then Number += AddSubs
+        If Number + AddSubs <= MaxRange AndAlso Number + AddSubs >= MinRange Then Number += AddSubs
         If Number - AddSubs <= MinRange Then Number -= AddSubs
         Return Number
     End Function
@@ -1089,9 +1095,11 @@ Public Class DLEffects
         'pixel computation
         For j As Integer = 0 To img1.Height - 1 Step gridStep
             For m As Integer = 0 To img1.Width - 1 Step gridStep
+                ' Each pixel's three bytes start at its row's offset (rows are padded to four bytes).
+                i = j * (bitmapRGB.ImageBytes.Length \ img1.Height) + m * 3
                 For k As Integer = 0 To (2)
                     bitmapRGB.ImageBytes(i) = CType(255 - bitmapRGB.ImageBytes(i), Byte)
-                    i += gridStep
+                    i += 1
                 Next
             Next
         Next
