@@ -129,15 +129,15 @@ Partial Public Class SqlLib
 
 		If Not _CacheConnectionList Is Nothing Then
 			For Each MyValuePair In _CacheConnectionList
-				MyValuePair = Nothing
+				MyValuePair.Value.Dispose()
 			Next
+			_CacheConnectionList.Clear()
 		End If
 	End Sub
 
 	''' <summary>
 	''' Hints are removed in list order, so "with (nolock)" goes before the bare "(nolock)" and
-	''' takes its WITH keyword with it. Replace is case-sensitive, so only the exact spellings in
-	''' the list are stripped; any other casing stays in the text.
+	''' takes its WITH keyword with it. Replace ignores case, so "WITH (nolock)" goes whole too.
 	''' </summary>
 	Private Function FixAzureSyntax(ByVal sqlText As String) As String
 		Dim myReturn As String = sqlText
@@ -156,7 +156,7 @@ Partial Public Class SqlLib
 
 			'Strip out unacceptable SQL Server syntax
 			For Each sValue As String In myList
-				myReturn = myReturn.Replace(sValue.ToString, "")
+				myReturn = Replace(myReturn, sValue.ToString, "", Compare:=CompareMethod.Text)
 			Next
 		Catch ex As Exception
 			ReportError(ex, "", DLLogger.LogSeverity_Enum.LogSeverity_Error)
