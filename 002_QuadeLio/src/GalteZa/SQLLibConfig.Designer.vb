@@ -1542,7 +1542,7 @@ Friend NotInheritable Class SQLLibConfig
         vbTab & "DECLARE @scriptIdentity BIT = 0," & vbCrLf &
         vbTab & vbTab & vbTab & "@AllowAllNulls BIT = 0," & vbCrLf &
         vbTab & vbTab & vbTab & "@scriptPK BIT = 1," & vbCrLf &
-        vbTab & vbTab & vbTab & "@tname NVARCHAR(300) = ''," & vbCrLf &
+        vbTab & vbTab & vbTab & "@tname NVARCHAR(300) = '{object_name}'," & vbCrLf &
         vbTab & vbTab & vbTab & "@st VARCHAR(4000) = '', " & vbCrLf &
         vbTab & vbTab & vbTab & "@st2 VARCHAR(500) = '' --> used for PK" & vbCrLf &
         vbCrLf &
