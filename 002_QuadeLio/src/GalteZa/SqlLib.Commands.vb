@@ -233,7 +233,7 @@ Partial Public Class SqlLib
 
     Public Function ObjectExists(ByVal objectName As String) As Boolean
         Dim sSQL As String = GetSQLStatementByType("sql_objectExists")
-        sSQL = Replace(Replace(sSQL, "{object_name}", Replace(objectName, "'", "''")), "{database}", Settings.Database)
+        sSQL = Replace(Replace(sSQL, "{object_name}", Replace(objectName, "'", "''")), "{database}", Replace(Settings.Database, "'", "''"))
         Dim o As Object = ExecuteCommand_GetSingleResult(sSQL)
         Return o IsNot Nothing AndAlso Not IsDBNull(o) AndAlso Val(o.ToString) <> 0
     End Function

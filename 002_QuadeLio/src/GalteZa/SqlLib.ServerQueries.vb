@@ -53,7 +53,7 @@ Partial Public Class SqlLib
     ''' </summary>
     Public Function GetTables(ByVal fullDetails As Boolean, Optional ByVal makeWritable As Boolean = False) As DataTable
         Dim sSQL As String = GetSQLStatementByType(If(fullDetails, "sql_ListTables_Full", "sql_ListTables_Simple"))
-        sSQL = Replace(sSQL, "{database}", Settings.Database)
+        sSQL = Replace(sSQL, "{database}", Replace(Settings.Database, "'", "''"))
         Return MapTableColumns(OpenDataTable(sSQL, "Tables", -1, makeWritable))
     End Function
 
