@@ -447,6 +447,14 @@ Partial Public Class SqlLib
         End Try
     End Sub
     ''' <summary>
+    ''' Fills a template's {db_name}: inside a string literal ('{db_name}') with quotes doubled,
+    ''' and elsewhere, where it names the database, in brackets with "]" doubled.
+    ''' </summary>
+    Private Shared Function FillDbName(ByVal sSQL As String, ByVal sDatabase As String) As String
+        sSQL = Replace(sSQL, "'{db_name}'", "'" & Replace(sDatabase, "'", "''") & "'")
+        Return Replace(sSQL, "{db_name}", "[" & Replace(sDatabase, "]", "]]") & "]")
+    End Function
+    ''' <summary>
     ''' Builds the search SQL by filling the {db_name}, {search_string} and {object_type_filter}
     ''' placeholders of the configured template for the current server type.
     ''' </summary>
@@ -467,10 +475,8 @@ Partial Public Class SqlLib
                 sSQL = Replace(sSQL, "1=0", "sm.definition LIKE '{search_string}'")
             End If
         End If
-        ' Replace template with actual DB name: quotes doubled inside its string literals, and in
-        ' brackets with "]" doubled where it names the database
-        sSQL = Replace(sSQL, "'{db_name}'", "'" & Replace(sDatabase, "'", "''") & "'")
-        sSQL = Replace(sSQL, "{db_name}", "[" & Replace(sDatabase, "]", "]]") & "]")
+        ' Replace template with actual DB name
+        sSQL = FillDbName(sSQL, sDatabase)
         ' Replace template with actual search string
         ' Match to the beginning of the string
         If MatchType = SqlLib.EnumSearchWildCardSwitch.BeginsWith Then

@@ -60,10 +60,7 @@ Partial Public Class SqlLib
             Dim dt As DataTable
 
 
-            ' The name is a string literal where quoted and an identifier elsewhere, so each takes
-            ' its own escaping: quotes doubled, or brackets around it with "]" doubled.
-            sSQL = Replace(sSQL, "'{db_name}'", "'" & Replace(WhichDatabase, "'", "''") & "'")
-            sSQL = Replace(sSQL, "{db_name}", "[" & Replace(WhichDatabase, "]", "]]") & "]")
+            sSQL = FillDbName(sSQL, WhichDatabase)
             dt = _ParentSqlLib.OpenDataTable(sSQL, "ObjectsChecksum", -1, False)
 
             If _DatabaseObjectChecksumList.DT Is Nothing Then
