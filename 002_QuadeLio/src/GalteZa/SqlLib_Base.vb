@@ -150,8 +150,6 @@ Partial Public Class SqlLib
 			With myList
 				.Add("with (nolock)")
 				.Add("(nolock)")
-				.Add("WITH (NOLOCK)")
-				.Add("(NOLOCK)")
 			End With
 
 			'Strip out unacceptable SQL Server syntax
